@@ -1,0 +1,39 @@
+Imports System.IO
+
+Public Class StartTests
+
+    ''' <summary>
+    ''' frmMenu.Main builds the menu with its resources; without a database the three counting
+    ''' screens refuse to open.
+    ''' </summary>
+    <Fact>
+    Public Sub MenuOpensAndAsksForSetupWithoutDatabase()
+        File.Delete("\My Documents\stocktake.sdf")
+        Dim menu As frmMenu = Nothing
+        Dim messages As New List(Of String)
+        Dim images As Object() = Nothing
+        Dim onIdle As EventHandler =
+            Sub()
+                If menu IsNot Nothing OrElse Application.OpenForms.Count = 0 Then Return
+                menu = CType(Application.OpenForms(0), frmMenu)
+                images = {menu.PictureBox1.Image, menu.PictureBox2.Image, menu.PictureBox3.Image, menu.PictureBox4.Image, menu.Icon}
+                For Each picture In {menu.PictureBox1, menu.PictureBox2, menu.PictureBox3}
+                    messages.AddRange(Answering(Sub() Click(picture), "OK"))
+                Next
+                menu.Close()
+            End Sub
+        AddHandler Application.Idle, onIdle
+        Try
+            frmMenu.Main()
+        Finally
+            RemoveHandler Application.Idle, onIdle
+        End Try
+
+        Assert.All(images, Sub(i) Assert.NotNull(i))
+        Assert.Equal({"Edit"}, menu.Menu.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
+        Assert.Equal({"Counted Stock", "New Barcode"}, menu.Menu.MenuItems(0).MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
+        Assert.Equal(Enumerable.Repeat("No database installed, please run setup", 3), messages)
+        Assert.Equal(0, Application.OpenForms.Count)
+    End Sub
+
+End Class
