@@ -261,6 +261,7 @@ Public Class frmImport
 
         End Try
 
+        Define.sSQL = ""
         fp = New StreamReader(strFname)
 
         ' The first line is read before the loop and replaced at the top of each pass, so the
@@ -313,8 +314,8 @@ Public Class frmImport
             If Trim(MyAccountNo) > "" Then
                 AddRec(MyAccountNo, MyTitle, MyRemarks, MyRRP, MyCost)
                 ' AddRec only appends the value tuple to Define.sSQL, so the "insert into inventry
-                ' values " prefix is put in front here. Define.sSQL is cleared after each row, so
-                ' every statement inserts exactly one row.
+                ' values " prefix is put in front here. Define.sSQL is cleared before the first row
+                ' and after each row, so every statement inserts exactly one row.
                 Define.sSQL = sSQL + Define.sSQL
                 cmd.CommandText = Define.sSQL
 
