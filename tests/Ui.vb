@@ -44,32 +44,35 @@ Module Ui
     ''' <summary>
     ''' Runs act and answers each modal dialog it opens with the next reply: a message box by the
     ''' button whose text is the reply, a file dialog by typing the reply as the file name and
-    ''' pressing its Open button. Returns the message of each message box and the title of each
-    ''' file dialog, in order.
+    ''' pressing its Open button. A dialog beyond the replies is cancelled, so a test fails rather
+    ''' than waits. Returns the message of each message box and the title of each file dialog.
     ''' </summary>
     Function Answering(ByVal act As Action, ByVal ParamArray replies() As String) As List(Of String)
         Dim seen As New List(Of String)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick,
             Sub()
-                For Each f As Form In Application.OpenForms
-                    If Not f.Modal OrElse Not f.Visible OrElse seen.Count >= replies.Length Then Continue For
-                    Dim reply As String = replies(seen.Count)
-                    timer.Stop()
-                    If f.GetType().Name = "MessageBoxForm" Then
-                        seen.Add(CStr(Field(f, "msgbox_text")))
-                        For Each b As Button In CType(Field(f, "buttons"), Button())
-                            If b IsNot Nothing AndAlso b.Text.Replace("&", "") = reply Then b.PerformClick()
-                        Next
+                Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(o) o.Modal AndAlso o.Visible)
+                If f Is Nothing Then Return
+                timer.Stop()
+                Dim reply As String = If(seen.Count < replies.Length, replies(seen.Count), Nothing)
+                If f.GetType().Name = "MessageBoxForm" Then
+                    seen.Add(CStr(Field(f, "msgbox_text")))
+                    Dim buttons As Button() = CType(Field(f, "buttons"), Button()).Where(Function(b) b IsNot Nothing).ToArray()
+                    Dim chosen As Button = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = reply)
+                    If chosen Is Nothing Then chosen = buttons.Last()
+                    chosen.PerformClick()
+                Else
+                    Dim dialog As Object = Field(f, "owner")
+                    seen.Add(f.Text)
+                    If reply Is Nothing Then
+                        CType(Field(dialog, "cancelButton"), Button).PerformClick()
                     Else
-                        Dim dialog As Object = Field(f, "owner")
-                        seen.Add(f.Text)
                         CType(Field(dialog, "fileNameComboBox"), ComboBox).Text = reply
                         CType(Field(dialog, "openSaveButton"), Button).PerformClick()
                     End If
-                    timer.Start()
-                    Exit For
-                Next
+                End If
+                timer.Start()
             End Sub
         timer.Start()
         Try
