@@ -19,6 +19,7 @@ Module Sample
     ''' empty sample folder.
     ''' </summary>
     Sub NewRun()
+        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             f.Dispose()
         Next
@@ -62,6 +63,27 @@ Module Sample
     Function Import(ByVal ParamArray replies() As String) As List(Of String)
         Dim screen As frmImport = FromMenu(Of frmImport)(Function(m) m.PictureBox4)
         Return Answering(Sub() screen.cmdImport.PerformClick(), replies)
+    End Function
+
+    ''' <summary>
+    ''' A new run with the sample folder imported through the Data Interface screen.
+    ''' </summary>
+    Sub Imported()
+        NewRun()
+        WriteSample()
+        Import(Inventry)
+    End Sub
+
+    ''' <summary>
+    ''' Waits for the open pick list to fill, selects its first row and returns the codes it listed.
+    ''' </summary>
+    Function PickFirst() As List(Of String)
+        Dim list As frmList = Application.OpenForms.OfType(Of frmList)().Single()
+        Assert.True(PumpUntil(Function() list.DataGrid1.DataSource IsNot Nothing))
+        Dim codes As List(Of String) = CType(list.DataGrid1.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString()).ToList()
+        list.cmdSelect.PerformClick()
+        Assert.True(list.IsDisposed)
+        Return codes
     End Function
 
     ''' <summary>

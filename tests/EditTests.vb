@@ -1,0 +1,54 @@
+Public Class EditTests
+
+    Private Shared Function Listed(ByVal view As ListView) As IEnumerable(Of String)
+        Return view.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join(",", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text)))
+    End Function
+
+    Private Shared Function FromEditMenu(Of T As Form)(ByVal item As Func(Of frmMenu, MenuItem)) As T
+        Dim menu As New frmMenu()
+        menu.Show()
+        item(menu).PerformClick()
+        Return Application.OpenForms.OfType(Of T)().Last()
+    End Function
+
+    ''' <summary>
+    ''' Lists the in-use location's counts, relists on a change of location, and Remove deletes
+    ''' only the checked items.
+    ''' </summary>
+    <Fact>
+    Public Sub CountedStockRemovesTheCheckedItems()
+        Imported()
+        Execute("insert into [Shop] values ('A100', 'Pen', 7)")
+        Execute("insert into [Shop] values ('B200', 'Pad', 2)")
+        Execute("insert into [Store] values ('C300', 'Cup', 4)")
+        Dim screen As frmEditStock = FromEditMenu(Of frmEditStock)(Function(m) m.MenuItem2)
+        Assert.Equal({"A100,Pen,7", "B200,Pad,2"}, Listed(screen.listView1))
+        screen.ComboBox1.SelectedIndex = 1
+        Assert.Equal({"C300,Cup,4"}, Listed(screen.listView1))
+        screen.ComboBox1.SelectedIndex = 0
+
+        screen.listView1.Items(1).Checked = True
+        screen.cmdRemove.PerformClick()
+
+        Assert.Equal({"A100,Pen,7"}, Listed(screen.listView1))
+        Assert.Equal({"A100,Pen,7"}, Rows("select * from [Shop]"))
+        Assert.Equal({"C300,Cup,4"}, Rows("select * from [Store]"))
+    End Sub
+
+    <Fact>
+    Public Sub NewBarcodesRemovesTheCheckedPairs()
+        Imported()
+        Execute("insert into newbarcode values ('A100', '111')")
+        Execute("insert into newbarcode values ('A100', '222')")
+        Dim screen As frmEditNCode = FromEditMenu(Of frmEditNCode)(Function(m) m.MenuItem3)
+        Dim view As ListView = screen.Controls.OfType(Of ListView)().Single()
+        Assert.Equal({"A100,111", "A100,222"}, Listed(view))
+
+        view.Items(0).Checked = True
+        screen.cmdRemove.PerformClick()
+
+        Assert.Equal({"A100,222"}, Listed(view))
+        Assert.Equal({"A100,222"}, Rows("select * from newbarcode"))
+    End Sub
+
+End Class

@@ -1,0 +1,83 @@
+Public Class EnquiryTests
+
+    ''' <summary>
+    ''' The item's details with its stock summed over every location; ? lists the locations and
+    ''' Return closes that list.
+    ''' </summary>
+    <Fact>
+    Public Sub InventoryShowsTheItemAndItsStockOverAllLocations()
+        Imported()
+        Execute("insert into [Shop] values ('A100', 'Pen', 7)")
+        Execute("insert into [Store] values ('A100', 'Pen', 5)")
+        Dim screen As frmInventry = FromMenu(Of frmInventry)(Function(m) m.PictureBox2)
+
+        screen.txtInput.Text = "9300001"
+        screen.cmdGo.PerformClick()
+
+        Assert.Equal({"A100", "Pen", "Blue ink", "2.5", "1.25", "12"}, {screen.txtAccountNo.Text, screen.txtTitle.Text, screen.txtRemarks.Text, screen.txtPrice1.Text, screen.txtCost.Text, screen.txtOnHand.Text})
+        screen.cmdSum.PerformClick()
+        Dim summary As frmSummary = Application.OpenForms.OfType(Of frmSummary)().Single()
+        Assert.Equal({"Shop,7", "Store,5"}, CType(summary.DataGrid1.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) String.Join(",", r.ItemArray)))
+        summary.Button1.PerformClick()
+        Assert.True(summary.IsDisposed)
+        Assert.False(screen.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub InventoryDelRemovesTheLastCharacter()
+        Imported()
+        Dim screen As frmInventry = FromMenu(Of frmInventry)(Function(m) m.PictureBox2)
+        screen.Button1.PerformClick()
+        screen.Button2.PerformClick()
+        screen.Button3.PerformClick()
+
+        screen.Button14.PerformClick()
+
+        Assert.Equal("12", screen.txtInput.Text)
+    End Sub
+
+    <Fact>
+    Public Sub NewBarcodeIsSavedForAPickedStockCode()
+        Imported()
+        Dim screen As frmNewBarcode = FromMenu(Of frmNewBarcode)(Function(m) m.PictureBox3)
+        screen.txtInput.Text = "Pad"
+        screen.cmdList.PerformClick()
+        Assert.Equal({"B200"}, PickFirst())
+        Assert.True(PumpUntil(Function() screen.txtAccountNo.Text = "B200"))
+
+        screen.txtInput.Text = "9300002"
+        screen.cmdAdd.PerformClick()
+        Assert.Equal("9300002", screen.txtNewBarcode.Text)
+        screen.cmdSave.PerformClick()
+
+        Assert.Equal({"B200,9300002"}, Rows("select * from newbarcode"))
+    End Sub
+
+    ''' <summary>
+    ''' Add takes only a number, Un Do drops the pending barcode, and only a stock code (not a
+    ''' barcode) finds the item.
+    ''' </summary>
+    <Fact>
+    Public Sub NewBarcodeAddAndUnDo()
+        Imported()
+        Dim screen As frmNewBarcode = FromMenu(Of frmNewBarcode)(Function(m) m.PictureBox3)
+        screen.txtInput.Text = "9300001"
+        screen.cmdGo.PerformClick()
+        Assert.Equal("No Record In File", screen.txtTitle.Text.Trim())
+        screen.txtInput.Text = "c300"
+        screen.cmdGo.PerformClick()
+        Assert.Equal("C300", screen.txtAccountNo.Text)
+
+        screen.txtInput.Text = "12AB"
+        screen.cmdAdd.PerformClick()
+        Assert.Equal("", screen.txtNewBarcode.Text)
+        screen.txtInput.Text = "555"
+        screen.cmdAdd.PerformClick()
+        screen.cmdUnDo.PerformClick()
+
+        Assert.Equal("", screen.txtNewBarcode.Text)
+        Assert.False(screen.cmdSave.Enabled)
+        Assert.True(screen.txtInput.Enabled)
+    End Sub
+
+End Class
