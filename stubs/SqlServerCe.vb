@@ -100,9 +100,6 @@ Namespace System.Data.SqlServerCe
 
         Public Property ConnectionString As String
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal connectionString As String)
             Me.ConnectionString = connectionString
         End Sub
