@@ -60,7 +60,7 @@ Public Class DataInterfaceTests
         Execute("insert into [Shop] values ('A100', 'Pen', 7)")
         Execute("insert into [Store] values ('C300', 'Cup', 2)")
 
-        FromMenu(Of frmImport)(Function(m) m.PictureBox4).cmdSave.PerformClick()
+        FromMenu(Of frmImport)(Sub(m) Click(m.PictureBox4)).cmdSave.PerformClick()
 
         Assert.Equal({"Account No,Title,Quantity", "A100,Pen,7"}, Lines("Shop.csv"))
         Assert.Equal({"Account No,Title,Quantity", "C300,Cup,2"}, Lines("Store.csv"))
@@ -79,7 +79,7 @@ Public Class DataInterfaceTests
         Execute("insert into [..\Bay] values ('A100', 'Pen', 1)")
         Define.gFldName = ""
 
-        FromMenu(Of frmImport)(Function(m) m.PictureBox4).cmdSave.PerformClick()
+        FromMenu(Of frmImport)(Sub(m) Click(m.PictureBox4)).cmdSave.PerformClick()
 
         Assert.Equal({"Account No,Title,Quantity"}, Lines("Shop.csv"))
         Assert.Equal({"Shop.csv", "inventry.csv", "location.csv"}, Directory.GetFiles(Folder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
@@ -90,7 +90,7 @@ Public Class DataInterfaceTests
     Public Sub ExportWithNoRecordedFolderWritesIntoMyDocuments()
         NewRun()
         File.Delete("\My Documents\Counter.csv")
-        Dim screen As frmImport = FromMenu(Of frmImport)(Function(m) m.PictureBox4)
+        Dim screen As frmImport = FromMenu(Of frmImport)(Sub(m) Click(m.PictureBox4))
         screen.createDB()
         screen.SaveToLocationDbf("Counter")
         screen.createInvTbl("Counter")
@@ -108,7 +108,7 @@ Public Class DataInterfaceTests
         Execute("insert into [Shop] values ('A100', 'Pen', 7)")
         Execute("insert into [Store] values ('A100', 'Pen', 5)")
         Execute("insert into [Store] values ('C300', 'Cup', 2)")
-        FromMenu(Of frmImport)(Function(m) m.PictureBox4).cmdTotal.PerformClick()
+        FromMenu(Of frmImport)(Sub(m) Click(m.PictureBox4)).cmdTotal.PerformClick()
         Return Application.OpenForms.OfType(Of frmTotal)().Last()
     End Function
 

@@ -4,13 +4,6 @@ Public Class EditTests
         Return view.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join(",", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text)))
     End Function
 
-    Private Shared Function FromEditMenu(Of T As Form)(ByVal item As Func(Of frmMenu, MenuItem)) As T
-        Dim menu As New frmMenu()
-        menu.Show()
-        item(menu).PerformClick()
-        Return Application.OpenForms.OfType(Of T)().Last()
-    End Function
-
     ''' <summary>
     ''' Lists the in-use location's counts, relists on a change of location, and Remove deletes
     ''' only the checked items.
@@ -21,7 +14,7 @@ Public Class EditTests
         Execute("insert into [Shop] values ('A100', 'Pen', 7)")
         Execute("insert into [Shop] values ('B200', 'Pad', 2)")
         Execute("insert into [Store] values ('C300', 'Cup', 4)")
-        Dim screen As frmEditStock = FromEditMenu(Of frmEditStock)(Function(m) m.MenuItem2)
+        Dim screen As frmEditStock = FromMenu(Of frmEditStock)(Sub(m) m.MenuItem2.PerformClick())
         Assert.Equal({"A100,Pen,7", "B200,Pad,2"}, Listed(screen.listView1))
         screen.ComboBox1.SelectedIndex = 1
         Assert.Equal({"C300,Cup,4"}, Listed(screen.listView1))
@@ -40,7 +33,7 @@ Public Class EditTests
         Imported()
         Execute("insert into newbarcode values ('A100', '111')")
         Execute("insert into newbarcode values ('A100', '222')")
-        Dim screen As frmEditNCode = FromEditMenu(Of frmEditNCode)(Function(m) m.MenuItem3)
+        Dim screen As frmEditNCode = FromMenu(Of frmEditNCode)(Sub(m) m.MenuItem3.PerformClick())
         Dim view As ListView = screen.Controls.OfType(Of ListView)().Single()
         Assert.Equal({"A100,111", "A100,222"}, Listed(view))
 

@@ -9,7 +9,7 @@ Public Class EnquiryTests
         Imported()
         Execute("insert into [Shop] values ('A100', 'Pen', 7)")
         Execute("insert into [Store] values ('A100', 'Pen', 5)")
-        Dim screen As frmInventry = FromMenu(Of frmInventry)(Function(m) m.PictureBox2)
+        Dim screen As frmInventry = FromMenu(Of frmInventry)(Sub(m) Click(m.PictureBox2))
 
         screen.txtInput.Text = "9300001"
         screen.cmdGo.PerformClick()
@@ -26,7 +26,7 @@ Public Class EnquiryTests
     <Fact>
     Public Sub InventoryDelRemovesTheLastCharacter()
         Imported()
-        Dim screen As frmInventry = FromMenu(Of frmInventry)(Function(m) m.PictureBox2)
+        Dim screen As frmInventry = FromMenu(Of frmInventry)(Sub(m) Click(m.PictureBox2))
         screen.Button1.PerformClick()
         screen.Button2.PerformClick()
         screen.Button3.PerformClick()
@@ -39,7 +39,7 @@ Public Class EnquiryTests
     <Fact>
     Public Sub NewBarcodeIsSavedForAPickedStockCode()
         Imported()
-        Dim screen As frmNewBarcode = FromMenu(Of frmNewBarcode)(Function(m) m.PictureBox3)
+        Dim screen As frmNewBarcode = FromMenu(Of frmNewBarcode)(Sub(m) Click(m.PictureBox3))
         screen.txtInput.Text = "Pad"
         screen.cmdList.PerformClick()
         Assert.Equal({"B200"}, PickFirst())
@@ -60,7 +60,7 @@ Public Class EnquiryTests
     <Fact>
     Public Sub NewBarcodeAddAndUnDo()
         Imported()
-        Dim screen As frmNewBarcode = FromMenu(Of frmNewBarcode)(Function(m) m.PictureBox3)
+        Dim screen As frmNewBarcode = FromMenu(Of frmNewBarcode)(Sub(m) Click(m.PictureBox3))
         screen.txtInput.Text = "9300001"
         screen.cmdGo.PerformClick()
         Assert.Equal("No Record In File", screen.txtTitle.Text.Trim())

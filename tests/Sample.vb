@@ -47,12 +47,13 @@ Module Sample
     End Sub
 
     ''' <summary>
-    ''' Clicks a menu picture, as the user taps it, and returns the screen it opened.
+    ''' Shows the menu, lets open tap a picture or an Edit item on it, and returns the screen that
+    ''' opened.
     ''' </summary>
-    Function FromMenu(Of T As Form)(ByVal picture As Func(Of frmMenu, PictureBox)) As T
+    Function FromMenu(Of T As Form)(ByVal open As Action(Of frmMenu)) As T
         Dim menu As New frmMenu()
         menu.Show()
-        Click(picture(menu))
+        open(menu)
         Return Application.OpenForms.OfType(Of T)().Last()
     End Function
 
@@ -61,7 +62,7 @@ Module Sample
     ''' in turn (Inventry for the file dialog). Returns the dialogs' messages and titles.
     ''' </summary>
     Function Import(ByVal ParamArray replies() As String) As List(Of String)
-        Dim screen As frmImport = FromMenu(Of frmImport)(Function(m) m.PictureBox4)
+        Dim screen As frmImport = FromMenu(Of frmImport)(Sub(m) Click(m.PictureBox4))
         Return Answering(Sub() screen.cmdImport.PerformClick(), replies)
     End Function
 

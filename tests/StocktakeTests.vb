@@ -8,7 +8,7 @@ Public Class StocktakeTests
     <Fact>
     Public Sub ScannedItemIsCountedIntoTheLocation()
         Imported()
-        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Function(m) m.PictureBox1)
+        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Sub(m) Click(m.PictureBox1))
         Assert.Equal({"Shop", "Store"}, screen.ComboBox1.Items.Cast(Of Object)().Select(Function(i) i.ToString()))
         Assert.Equal("Shop", screen.ComboBox1.Text)
 
@@ -33,7 +33,7 @@ Public Class StocktakeTests
         WriteSample()
         WriteCsv("barcode.csv", "Account No,Barcode", "A100,C300")
         Import(Inventry)
-        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Function(m) m.PictureBox1)
+        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Sub(m) Click(m.PictureBox1))
 
         Enter(screen, "C300")
         Assert.Equal("A100", screen.txtAccountNo.Text)
@@ -51,7 +51,7 @@ Public Class StocktakeTests
     <Fact>
     Public Sub AddUnDoAndSaveUpdateOrInsert()
         Imported()
-        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Function(m) m.PictureBox1)
+        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Sub(m) Click(m.PictureBox1))
         Enter(screen, "A100")
         screen.txtInput.Text = "4"
         screen.cmdAdd.PerformClick()
@@ -78,7 +78,7 @@ Public Class StocktakeTests
     Public Sub ChangingLocationIsRememberedAndShowsItsCount()
         Imported()
         Execute("insert into [Store] values ('A100', 'Pen', 9)")
-        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Function(m) m.PictureBox1)
+        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Sub(m) Click(m.PictureBox1))
         Enter(screen, "A100")
 
         screen.ComboBox1.SelectedIndex = 1
@@ -86,13 +86,13 @@ Public Class StocktakeTests
         Assert.Equal("9", screen.txtOnHand.Text)
         Assert.Equal({"Store"}, Rows("select * from inused"))
         screen.Dispose()
-        Assert.Equal("Store", FromMenu(Of frmStocktake)(Function(m) m.PictureBox1).ComboBox1.Text)
+        Assert.Equal("Store", FromMenu(Of frmStocktake)(Sub(m) Click(m.PictureBox1)).ComboBox1.Text)
     End Sub
 
     <Fact>
     Public Sub ListPicksAnItemForTheSearch()
         Imported()
-        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Function(m) m.PictureBox1)
+        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Sub(m) Click(m.PictureBox1))
         screen.txtInput.Text = "pe"
 
         screen.cmdList.PerformClick()
@@ -105,15 +105,15 @@ Public Class StocktakeTests
     <Fact>
     Public Sub KeyButtonsToggleTheOnScreenKeyboard()
         Imported()
-        Dim stocktake As frmStocktake = FromMenu(Of frmStocktake)(Function(m) m.PictureBox1)
+        Dim stocktake As frmStocktake = FromMenu(Of frmStocktake)(Sub(m) Click(m.PictureBox1))
         stocktake.Button6.PerformClick()
         Assert.True(stocktake.InputPanel1.Enabled)
         stocktake.Button6.PerformClick()
         Assert.False(stocktake.InputPanel1.Enabled)
-        Dim inventory As frmInventry = FromMenu(Of frmInventry)(Function(m) m.PictureBox2)
+        Dim inventory As frmInventry = FromMenu(Of frmInventry)(Sub(m) Click(m.PictureBox2))
         inventory.Button6.PerformClick()
         Assert.True(inventory.InputPanel1.Enabled)
-        Dim barcode As frmNewBarcode = FromMenu(Of frmNewBarcode)(Function(m) m.PictureBox3)
+        Dim barcode As frmNewBarcode = FromMenu(Of frmNewBarcode)(Sub(m) Click(m.PictureBox3))
         barcode.Button6.PerformClick()
         Assert.True(barcode.InputPanel1.Enabled)
     End Sub
