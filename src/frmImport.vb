@@ -174,6 +174,9 @@ Public Class frmImport
             Exit Sub
         End If
 
+        ' Each import decides from the files in its own folder.
+        Define.gNoBarcode = False
+        Define.gOneLocation = False
         If Not File.Exists(MyPathName + "\barcode.csv") Then
             response = MsgBox("Cannot find Barcode.csv file, do you want to work without barcode?", MsgBoxStyle.YesNo, "Smart POS")
             If response = MsgBoxResult.No Then Exit Sub

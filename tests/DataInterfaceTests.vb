@@ -39,6 +39,25 @@ Public Class DataInterfaceTests
         Assert.Empty(Rows("select * from barcode"))
     End Sub
 
+    ''' <summary>
+    ''' Agreeing to go on without barcode.csv and location.csv holds for that import only: a later
+    ''' import in the same run reads them from its folder.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportAfterAnImportWithoutBarcodeAndLocationReadsThem()
+        NewRun()
+        WriteCsv("inventry.csv", "Account No,Title", "A100,Pen")
+        Import(Inventry, "Yes", "Yes")
+        WriteSample()
+
+        Assert.Equal({"Do you want to save existing data", "Open"}, Import("No", Inventry))
+
+        Assert.Equal({"Shop", "Store"}, Rows("select * from location"))
+        Assert.Empty(Rows("select * from [Shop]"))
+        Assert.Empty(Rows("select * from [Store]"))
+        Assert.Equal({"A100,9300001", "C300,9300003"}, Rows("select * from barcode order by accountno"))
+    End Sub
+
     <Fact>
     Public Sub SecondImportOffersToExportTheCountsFirst()
         NewRun()
