@@ -203,6 +203,7 @@ here1:
         txtRemarks.Text = ""
         txtOnHand.Text = ""
         txtPrice1.Text = ""
+        txtCost.Text = ""
 here2:
         txtInput.Text = ""
         txtInput.Focus()

@@ -2,7 +2,7 @@ Public Class EnquiryTests
 
     ''' <summary>
     ''' The item's details with its stock summed over every location; ? lists the locations and
-    ''' Return closes that list.
+    ''' Return closes that list; a code not found clears the cost with the rest.
     ''' </summary>
     <Fact>
     Public Sub InventoryShowsTheItemAndItsStockOverAllLocations()
@@ -21,6 +21,9 @@ Public Class EnquiryTests
         summary.Button1.PerformClick()
         Assert.True(summary.IsDisposed)
         Assert.False(screen.IsDisposed)
+        screen.txtInput.Text = "Z999"
+        screen.cmdGo.PerformClick()
+        Assert.Equal({"No Record In File", ""}, {screen.txtTitle.Text.Trim(), screen.txtCost.Text})
     End Sub
 
     <Fact>
