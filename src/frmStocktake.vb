@@ -69,6 +69,7 @@ Public Class frmStocktake
         ' Having no locations makes this raise an error, which On Error turns into a quiet exit.
         ComboBox1.SelectedIndex = 0
 Err_Save:
+        If Not cn Is Nothing Then cn.Close()
         Exit Sub
 
     End Sub
@@ -82,13 +83,15 @@ Err_Save:
 
         'set the title for the chosen db
         If gInUseName = "" Then
-            ComboBox1.SelectedIndex = 0
+            If ComboBox1.Items.Count > 0 Then ComboBox1.SelectedIndex = 0
             gInUseName = Trim(ComboBox1.Text)
         Else
             ComboBox1.Text = Trim(gInUseName)
         End If
 
-        cmdSave.Enabled = True
+        ' Save waits for Add, and Add for an item found by a search.
+        cmdSave.Enabled = False
+        cmdAdd.Enabled = False
         gSearchFlag = False
 
         Cursor.Current = Cursors.Default
@@ -331,7 +334,7 @@ Err_Save:
                 GoTo Found
             Loop
 
-        Catch se As SqlException
+        Catch se As SqlCeException
             'skip
         Catch ex As Exception
             'skip
@@ -343,7 +346,7 @@ Err_Save:
 Found:
 
         'close recordset and db
-        dr.Close()
+        If Not dr Is Nothing Then dr.Close()
         dr = Nothing
 
         'Update
@@ -389,6 +392,7 @@ Found:
 
         cmdGo.Enabled = True
         cmdAdd.Enabled = False
+        cmdSave.Enabled = False
         cmdUnDo.Enabled = False
         txtInput.Enabled = True
         txtInput.Text = ""
@@ -449,7 +453,7 @@ Found:
                 GoTo Found2
             Loop
 
-        Catch se As SqlException
+        Catch se As SqlCeException
             MsgBox(se.Message, MsgBoxStyle.Critical, "SQL Error")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "General Error")
@@ -482,7 +486,7 @@ Found2:
                 GoTo FoundOK3
             Loop
 
-        Catch se As SqlException
+        Catch se As SqlCeException
             MsgBox(se.Message, MsgBoxStyle.Critical, "SQL Error")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "General Error")
@@ -492,16 +496,17 @@ Found2:
         txtTitle.Text = "         No Record In File"
         txtRemarks.Text = ""
         txtOnHand.Text = ""
+        cmdAdd.Enabled = False
 
 FoundOK3:
 
         txtInput.Text = ""
         txtInput.Focus()
 
-        dr2.Close()
+        If Not dr2 Is Nothing Then dr2.Close()
         dr2 = Nothing
 
-        dr3.Close()
+        If Not dr3 Is Nothing Then dr3.Close()
         dr3 = Nothing
 
         cn.Close()
@@ -544,7 +549,7 @@ FoundOK3:
                 GoTo FoundOK
             Loop
 
-        Catch se As SqlException
+        Catch se As SqlCeException
             MsgBox(se.Message)
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -555,7 +560,7 @@ FoundOK3:
         sSQL3 = ""
 FoundOK:
 
-        dr.Close()
+        If Not dr Is Nothing Then dr.Close()
         dr = Nothing
 
         cn.Close()
@@ -658,6 +663,9 @@ FoundOK:
         'set the title from the chosen db
 
         gInUseName = Trim(ComboBox1.Text)
+
+        ' A pending Add was counted against the location left, so it is undone, not saved here.
+        If cmdUnDo.Enabled Then cmdUnDo_Click(sender, e)
 
         ' Written before reading stock, so the chosen location is kept in the database for the
         ' next time the form loads.

@@ -74,19 +74,81 @@ Public Class StocktakeTests
         Assert.Equal({"A100,Pen,3"}, Rows("select * from [Shop]"))
     End Sub
 
+    ''' <summary>
+    ''' A new location shows its own count; an Add made at the location left is undone, not saved
+    ''' into the new one.
+    ''' </summary>
     <Fact>
     Public Sub ChangingLocationIsRememberedAndShowsItsCount()
         Imported()
         Execute("insert into [Store] values ('A100', 'Pen', 9)")
         Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Sub(m) Click(m.PictureBox1))
         Enter(screen, "A100")
+        screen.txtInput.Text = "3"
+        screen.cmdAdd.PerformClick()
 
         screen.ComboBox1.SelectedIndex = 1
 
         Assert.Equal("9", screen.txtOnHand.Text)
+        screen.cmdSave.PerformClick()
+        Assert.Empty(Rows("select * from [Shop]"))
+        Assert.Equal({"A100,Pen,9"}, Rows("select * from [Store]"))
         Assert.Equal({"Store"}, Rows("select * from inused"))
         screen.Dispose()
         Assert.Equal("Store", FromMenu(Of frmStocktake)(Sub(m) Click(m.PictureBox1)).ComboBox1.Text)
+    End Sub
+
+    ''' <summary>
+    ''' Add takes a count only for an item that a search found, and Save stores only an added count,
+    ''' once.
+    ''' </summary>
+    <Fact>
+    Public Sub SaveStoresOnlyAnAddedCountOfAFoundItem()
+        Imported()
+        Execute("insert into [Shop] values ('A100', 'Pen', 4)")
+        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Sub(m) Click(m.PictureBox1))
+        screen.txtInput.Text = "1"
+        screen.cmdAdd.PerformClick()
+        screen.cmdSave.PerformClick()
+
+        Enter(screen, "A100")
+        screen.cmdSave.PerformClick()
+        screen.txtInput.Text = "2"
+        screen.cmdAdd.PerformClick()
+        screen.cmdSave.PerformClick()
+        screen.cmdSave.PerformClick()
+        Enter(screen, "A100")
+        Enter(screen, "Z999")
+        screen.txtInput.Text = "5"
+        screen.cmdAdd.PerformClick()
+        screen.cmdSave.PerformClick()
+
+        Assert.Equal({"A100,Pen,6"}, Rows("select * from [Shop]"))
+    End Sub
+
+    ''' <summary>
+    ''' With no location (location.csv holds only its header) and no barcode table, the screen opens,
+    ''' and search and Save show the database's errors and go on.
+    ''' </summary>
+    <Fact>
+    Public Sub DatabaseErrorsAreShownAndTheScreenGoesOn()
+        NewRun()
+        WriteSample()
+        WriteCsv("location.csv", "Name")
+        Import(Inventry)
+        Execute("drop table barcode")
+        Dim screen As frmStocktake = FromMenu(Of frmStocktake)(Sub(m) Click(m.PictureBox1))
+        Assert.Empty(screen.ComboBox1.Items)
+
+        Dim messages As List(Of String) = Answering(Sub() Enter(screen, "A100"), "OK", "OK")
+        Assert.Equal("Pen", screen.txtTitle.Text)
+        screen.txtInput.Text = "5"
+        screen.cmdAdd.PerformClick()
+        messages.AddRange(Answering(Sub() screen.cmdSave.PerformClick(), "OK"))
+
+        Assert.Equal(3, messages.Count)
+        Assert.Contains("no such table: barcode", messages(0))
+        Assert.Equal("", screen.SBar1.Text)
     End Sub
 
     <Fact>
