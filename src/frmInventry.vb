@@ -102,7 +102,7 @@ Partial Public Class frmInventry
     End Sub
 
     Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
-        If Len(txtInput.Text) > 0 Then
+        If Len(Trim(txtInput.Text)) > 0 Then
             ' Removes the last character of the trimmed text, so trailing spaces go too. For
             ' example, "123 " becomes "12".
             txtInput.Text = Mid(txtInput.Text, 1, Len(Trim(txtInput.Text)) - 1)
@@ -167,7 +167,7 @@ Partial Public Class frmInventry
                 ' which keeps the typed text as the stock code.
                 GoTo here1
             Loop
-        Catch myException As SqlException
+        Catch myException As SqlCeException
             MsgBox(myException.Message, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "SQL Error")
         Catch myException As System.Exception
             MsgBox(myException.Message, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "General Error")
@@ -193,7 +193,7 @@ here1:
                 ' Skips the "No Record" reset below, so only the first inventry row is shown.
                 GoTo here2
             Loop
-        Catch myException As SqlException
+        Catch myException As SqlCeException
             MsgBox(myException.Message, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "SQL Error")
         Catch myException As System.Exception
             MsgBox(myException.Message, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "General Error")
@@ -204,13 +204,14 @@ here1:
         txtOnHand.Text = ""
         txtPrice1.Text = ""
         txtCost.Text = ""
+        cmdSum.Visible = False
 here2:
         txtInput.Text = ""
         txtInput.Focus()
 
-        sqlReader1.Close()
+        If Not sqlReader1 Is Nothing Then sqlReader1.Close()
         sqlReader1 = Nothing
-        reader2.Close()
+        If Not reader2 Is Nothing Then reader2.Close()
         reader2 = Nothing
         SqlCe.Close()
         SqlCe = Nothing
@@ -357,11 +358,14 @@ here2:
                     cmd.Parameters.Add(New SqlCeParameter("@qsold", qsold))
                     cmd.ExecuteNonQuery()
                 Catch myException As SqlCeException
+                    MsgBox(Err.Description)
                 Finally
 
                 End Try
             Loop
+            reader2.Close()
         Loop
+        reader1.Close()
         reader1 = Nothing
         reader2 = Nothing
         SqlCe.Close()

@@ -177,6 +177,7 @@ Public Class frmNewBarcode
         ' pending barcode. cmdAdd stays off until the next successful search.
         cmdGo.Enabled = True
         cmdAdd.Enabled = False
+        cmdSave.Enabled = False
         cmdUnDo.Enabled = False
         txtInput.Enabled = True
         txtInput.Text = ""
@@ -221,7 +222,7 @@ Public Class frmNewBarcode
             End While
 
 
-        Catch ex As SqlException
+        Catch ex As SqlCeException
             MsgBox(ex.Message, 16, "SQL Error")
         Catch ex As Exception
             MsgBox(ex.Message, 16, "General Error")
@@ -232,12 +233,13 @@ Public Class frmNewBarcode
             txtTitle.Text = "         No Record In File"
             txtRemarks.Text = ""
             txtNewBarcode.Text = ""
+            cmdAdd.Enabled = False
         End If
         ' Clearing the input after every search is what lets the same box then take the new
         ' barcode, which cmdAdd copies from here.
         txtInput.Text = ""
         txtInput.Focus()
-        CmdReader.Close()
+        If Not CmdReader Is Nothing Then CmdReader.Close()
         CmdReader = Nothing
         cn.Close()
         cn = Nothing
@@ -281,6 +283,8 @@ Public Class frmNewBarcode
         ' This resets the flag so a value left from an earlier pick does not keep this form alive
         ' on deactivation.
         gSearchFlag = False
+        ' Add waits for a stock code found by a search.
+        cmdAdd.Enabled = False
         Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 

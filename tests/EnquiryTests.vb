@@ -37,12 +37,41 @@ Public Class EnquiryTests
         screen.Button14.PerformClick()
 
         Assert.Equal("12", screen.txtInput.Text)
+        screen.txtInput.Text = "  "
+        screen.Button14.PerformClick()
+        Assert.Equal("", screen.txtInput.Text.Trim())
     End Sub
 
+    ''' <summary>
+    ''' A lookup that fails shows the database's error, and the screen goes on: Inventory without
+    ''' the barcode table still finds the stock code, New Barcode without inventry finds nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub FailedLookupsShowTheErrorAndTheScreenGoesOn()
+        Imported()
+        Execute("drop table barcode")
+        Dim inventory As frmInventry = FromMenu(Of frmInventry)(Sub(m) Click(m.PictureBox2))
+        inventory.txtInput.Text = "A100"
+        Assert.Contains("no such table: barcode", Assert.Single(Answering(Sub() inventory.cmdGo.PerformClick(), "OK")))
+        Assert.Equal("Pen", inventory.txtTitle.Text)
+
+        Execute("drop table inventry")
+        Dim barcode As frmNewBarcode = FromMenu(Of frmNewBarcode)(Sub(m) Click(m.PictureBox3))
+        barcode.txtInput.Text = "A100"
+        Assert.Single(Answering(Sub() barcode.cmdGo.PerformClick(), "OK"))
+        Assert.Equal("No Record In File", barcode.txtTitle.Text.Trim())
+    End Sub
+
+    ''' <summary>
+    ''' Save stores the barcode once, and Add takes one only for a stock code that a search found.
+    ''' </summary>
     <Fact>
     Public Sub NewBarcodeIsSavedForAPickedStockCode()
         Imported()
         Dim screen As frmNewBarcode = FromMenu(Of frmNewBarcode)(Sub(m) Click(m.PictureBox3))
+        screen.txtInput.Text = "1"
+        screen.cmdAdd.PerformClick()
+        screen.cmdSave.PerformClick()
         screen.txtInput.Text = "Pad"
         screen.cmdList.PerformClick()
         Assert.Equal({"B200"}, PickFirst())
@@ -51,6 +80,14 @@ Public Class EnquiryTests
         screen.txtInput.Text = "9300002"
         screen.cmdAdd.PerformClick()
         Assert.Equal("9300002", screen.txtNewBarcode.Text)
+        screen.cmdSave.PerformClick()
+        screen.cmdSave.PerformClick()
+        screen.txtInput.Text = "B200"
+        screen.cmdGo.PerformClick()
+        screen.txtInput.Text = "Z999"
+        screen.cmdGo.PerformClick()
+        screen.txtInput.Text = "555"
+        screen.cmdAdd.PerformClick()
         screen.cmdSave.PerformClick()
 
         Assert.Equal({"B200,9300002"}, Rows("select * from newbarcode"))
