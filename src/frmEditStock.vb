@@ -22,10 +22,10 @@ Public Class frmEditStock
     Private Sub frmEditStock_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Call SaveToInLocation()
-        ' An empty gInUseName takes the first location and stores it. Otherwise the stored name is
-        ' put back in the combo box.
+        ' An empty gInUseName takes the first location, if there is one, and stores it. Otherwise
+        ' the stored name is put back in the combo box.
         If Define.gInUseName = "" Then
-            ComboBox1.SelectedIndex = 0
+            If ComboBox1.Items.Count > 0 Then ComboBox1.SelectedIndex = 0
             Define.gInUseName = Trim(ComboBox1.Text)
         Else
             ComboBox1.Text = Trim(Define.gInUseName)
@@ -91,6 +91,7 @@ Public Class frmEditStock
 
         Exit Sub
 recouperr:
+        If Not SQLconn Is Nothing Then SQLconn.Close()
     End Sub
 
     ''' <summary>
@@ -124,28 +125,35 @@ recouperr:
             ' Table names cannot be parameters, so the name is bracketed with any ] doubled. For
             ' example, A]B becomes [A]]B].
             SQLcmd1 = New System.Data.SqlServerCe.SqlCeCommand("select * from [" & Replace(tFileName, "]", "]]") & "]", SQLconn)
-            SQLdr = SQLcmd1.ExecuteReader()
+            Try
+                SQLdr = SQLcmd1.ExecuteReader()
 
-            listView1.Items.Clear()
-            While (SQLdr.Read() = True)
-                Dim MyKey As String
-                Dim Mytitle As String
-                Dim MyQty As Double
-                Dim objitem As System.Windows.Forms.ListViewItem
+                listView1.Items.Clear()
+                While (SQLdr.Read() = True)
+                    Dim MyKey As String
+                    Dim Mytitle As String
+                    Dim MyQty As Double
+                    Dim objitem As System.Windows.Forms.ListViewItem
 
-                MyKey = SQLdr("accountno").ToString
-                Mytitle = SQLdr("title").ToString
-                MyQty = CDbl(SQLdr("onhandq").ToString)
+                    MyKey = SQLdr("accountno").ToString
+                    Mytitle = SQLdr("title").ToString
+                    MyQty = CDbl(SQLdr("onhandq").ToString)
 
-                objitem = New System.Windows.Forms.ListViewItem(MyKey)
-                objitem.SubItems.Add(Mytitle)
-                objitem.SubItems.Add(CStr(MyQty))
+                    objitem = New System.Windows.Forms.ListViewItem(MyKey)
+                    objitem.SubItems.Add(Mytitle)
+                    objitem.SubItems.Add(CStr(MyQty))
 
-                listView1.Items.Add(objitem)
-            End While
+                    listView1.Items.Add(objitem)
+                End While
+                SQLdr.Close()
+            Catch ex As System.Data.SqlServerCe.SqlCeException
+                MsgBox(Err.Description)
+            Finally
+                ' The connection is let go even when the query or a row fails.
+                SQLconn.Close()
+            End Try
             SQLdr = Nothing
 
-            SQLconn.Close()
             SQLconn = Nothing
         End If
     End Sub

@@ -29,6 +29,16 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub CountedStockOpensEmptyWithoutADatabase()
+        NewRun()
+
+        Dim screen As frmEditStock = FromMenu(Of frmEditStock)(Sub(m) m.MenuItem2.PerformClick())
+
+        Assert.Equal({"Account No", "Title", "Stock", "recordid"}, screen.listView1.Columns.Cast(Of ColumnHeader)().Select(Function(c) c.Text))
+        Assert.Empty(screen.listView1.Items)
+    End Sub
+
+    <Fact>
     Public Sub NewBarcodesRemovesTheCheckedPairs()
         Imported()
         Execute("insert into newbarcode values ('A100', '111')")
