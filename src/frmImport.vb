@@ -283,6 +283,12 @@ Public Class frmImport
             sChar = sLine
             s1 = ","
 
+            ' Fields missing from a short line stay blank rather than keep the line before's.
+            MyAccountNo = ""
+            MyTitle = ""
+            MyRemarks = ""
+            MyRRP = ""
+            MyCost = ""
             sy = Split(sChar, s1)
             For x = 0 To sy.GetUpperBound(0)
                 A = sy(x)
@@ -311,12 +317,13 @@ Public Class frmImport
             Next
 
             ' A non-numeric price becomes 0 so the number slots in the SQL text always hold a
-            ' number.
-            If Not IsNumeric(MyRRP) Then MyRRP = "0"
-            If Not IsNumeric(MyCost) Then MyCost = "0"
+            ' number. The file writes prices with a point whatever the device's culture, so they
+            ' are read and written back in the invariant culture.
+            If Not Double.TryParse(MyRRP, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, Nothing) Then MyRRP = "0"
+            If Not Double.TryParse(MyCost, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, Nothing) Then MyCost = "0"
             ' A line with a blank account number is skipped.
             If Trim(MyAccountNo) > "" Then
-                AddRec(MyAccountNo, MyTitle, MyRemarks, MyRRP, MyCost)
+                AddRec(MyAccountNo, MyTitle, MyRemarks, Val(MyRRP), Val(MyCost))
                 ' AddRec only appends the value tuple to Define.sSQL, so the "insert into inventry
                 ' values " prefix is put in front here. Define.sSQL is cleared before the first row
                 ' and after each row, so every statement inserts exactly one row.
@@ -327,6 +334,9 @@ Public Class frmImport
                     cmd.ExecuteNonQuery()
                 Catch ex As SqlCeException
                     MsgBox(Err.Description)
+                    fp.Close()
+                    cmd.Dispose()
+                    conn.Close()
                     Exit Sub
                 Finally
 
@@ -353,7 +363,7 @@ Public Class frmImport
 
         ' If building the tuple fails, Define.sSQL is left as it was.
         On Error GoTo AddRecError
-        Define.sSQL = Define.sSQL & "('" & Replace(MyAccountNo, "'", "''") & "','" & Replace(MyTitle, "'", "''") & "','" & Replace(MyRemarks, "'", "''") & "',0," & MyRRP & "," & MyCost & ")"
+        Define.sSQL = Define.sSQL & "('" & Replace(MyAccountNo, "'", "''") & "','" & Replace(MyTitle, "'", "''") & "','" & Replace(MyRemarks, "'", "''") & "',0," & Str(MyRRP) & "," & Str(MyCost) & ")"
         Exit Sub
 AddRecError:
     End Sub
@@ -421,6 +431,8 @@ AddRecError:
                 sChar = sLine
                 s1 = ","
 
+                MyAccountNo = ""
+                MyBcode = ""
                 sy = Split(sChar, s1)
                 For x = 0 To sy.GetUpperBound(0)
                     A = sy(x)
@@ -447,6 +459,8 @@ AddRecError:
 
                     Catch ex As SqlCeException
                         MsgBox(Err.Description)
+                        fp.Close()
+                        conn.Close()
                         Exit Sub
                     Finally
 
@@ -699,7 +713,7 @@ NoLocation:
                 cnt = cnt + 1
                 txtSaved.Text = Trim(CStr(cnt))
             End While
-        Catch myExpection As SqlClient.SqlException
+        Catch myExpection As SqlCeException
             MsgBox(myExpection.Message, MsgBoxStyle.Critical, "SQL Error")
         Catch myExpection As Exception
             MsgBox(myExpection.Message, MsgBoxStyle.Critical, "General Error")
@@ -777,7 +791,7 @@ NoLocation:
                 cnt = cnt + 1
                 txtSaved.Text = Trim(CStr(cnt))
             End While
-        Catch myExpection As SqlClient.SqlException
+        Catch myExpection As SqlCeException
             MsgBox(myExpection.Message, MsgBoxStyle.Critical, "SQL Error")
         Catch myExpection As Exception
             MsgBox(myExpection.Message, MsgBoxStyle.Critical, "General Error")
@@ -930,6 +944,7 @@ NoLocation:
 
             Catch ex As SqlCeException
                 MsgBox(Err.Description)
+                conn.Close()
                 Exit Sub
             Finally
 

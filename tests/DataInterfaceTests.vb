@@ -10,11 +10,12 @@ Public Class DataInterfaceTests
     Public Sub ImportLoadsTheFolderPickedInTheDialog()
         NewRun()
         WriteSample()
+        WriteCsv("barcode.csv", "Account No,Barcode", "A100,9300001", "B200", "C300,9300003")
 
         Assert.Equal({"Open"}, Import(Inventry))
 
         Assert.Equal({"A100,Pen,Blue ink,0,2.5,1.25", "B200,Pad,A4,0,3,1.5", "C300,Cup,Large,0,4,2"}, Rows("select * from inventry order by accountno"))
-        Assert.Equal({"A100,9300001", "C300,9300003"}, Rows("select * from barcode order by accountno"))
+        Assert.Equal({"A100,9300001", "B200,", "C300,9300003"}, Rows("select * from barcode order by accountno"))
         Assert.Equal({"Shop", "Store"}, Rows("select * from location"))
         Assert.Empty(Rows("select * from [Store]"))
         Assert.Equal({"Shop"}, Rows("select * from inused"))
@@ -23,17 +24,18 @@ Public Class DataInterfaceTests
 
     ''' <summary>
     ''' The first line is a header, a blank account number skips the line, the flagged characters
-    ''' become X and a price that is not a number becomes 0. Without location.csv and barcode.csv,
-    ''' when the user agrees, there is one Warehouse location and no barcodes.
+    ''' become X, a price that is not a number becomes 0 and fields missing from a short line are
+    ''' blank. Without location.csv and barcode.csv, when the user agrees, there is one Warehouse
+    ''' location and no barcodes.
     ''' </summary>
     <Fact>
     Public Sub ImportRulesAndMissingFiles()
         NewRun()
-        WriteCsv("inventry.csv", "A000,Header,Line,1,1", "A'1,Pen#2,50%,x,1", ",No code,,1,1", "B@2,Cup,$,2,y")
+        WriteCsv("inventry.csv", "A000,Header,Line,1,1", "A'1,Pen#2,50%,x,1", ",No code,,1,1", "B@2,Cup,$,2,y", "C3,Mug")
 
         Assert.Equal({"Open", "Cannot find Barcode.csv file, do you want to work without barcode?", "Cannot find Location.csv file, do you want to work with one location only?"}, Import(Inventry, "Yes", "Yes"))
 
-        Assert.Equal({"AX1,PenX2,50X,0,0,1", "BX2,Cup,X,0,2,0"}, Rows("select * from inventry order by accountno"))
+        Assert.Equal({"AX1,PenX2,50X,0,0,1", "BX2,Cup,X,0,2,0", "C3,Mug,,0,0,0"}, Rows("select * from inventry order by accountno"))
         Assert.Equal({"Warehouse"}, Rows("select * from location"))
         Assert.Empty(Rows("select * from [Warehouse]"))
         Assert.Empty(Rows("select * from barcode"))
@@ -56,6 +58,24 @@ Public Class DataInterfaceTests
         Assert.Empty(Rows("select * from [Shop]"))
         Assert.Empty(Rows("select * from [Store]"))
         Assert.Equal({"A100,9300001", "C300,9300003"}, Rows("select * from barcode order by accountno"))
+    End Sub
+
+    ''' <summary>
+    ''' The file's prices have a point for decimals, also on a device whose culture writes a comma.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportReadsPricesAlikeInACommaCulture()
+        NewRun()
+        WriteSample()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Import(Inventry)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+
+        Assert.Equal({"2.5,1.25", "3,1.5", "4,2"}, Rows("select retail, cost from inventry order by accountno"))
     End Sub
 
     <Fact>
