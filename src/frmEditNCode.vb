@@ -74,6 +74,7 @@ Public Class frmEditNCode
 
                 listView1.Items.Add(objitem)
             End While
+            SQLdr.Close()
             SQLdr = Nothing
 
             SQLconn.Close()

@@ -47,8 +47,8 @@ Public Class frmList
             da.SelectCommand = cmd
             da.Fill(ds, "inventry")
             DataGrid1.DataSource = ds.Tables("Inventry")
-        Catch ex As System.Data.SqlClient.SqlException
-            Dim sqlEx As System.Data.SqlClient.SqlException = ex
+        Catch ex As SqlCeException
+            Dim sqlEx As SqlCeException = ex
             MsgBox(sqlEx.Message, MsgBoxStyle.Critical, "SQL Error")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "General Error")

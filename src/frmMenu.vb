@@ -292,11 +292,13 @@ L0:
             Define.gInUseName = dtrq("name").ToString()
             Exit Do
         Loop
+        dtrq.Close()
         connq.Close()
         dtrq = Nothing
         Cursor.Current = Cursors.Default
         Exit Sub
 L0:
+        If Not connq Is Nothing Then connq.Close()
     End Sub
 
 

@@ -34,6 +34,7 @@ Partial Public Class frmTotal
             MyName = Trim(MyName)
             ListBox1.Items.Add(MyName)
         End While
+        rdr.Close()
         rdr = Nothing
 
     End Sub
@@ -104,7 +105,9 @@ Partial Public Class frmTotal
 
                 SaveTotal(myAccountNo, myTitle, myOnhandq)
             End While
+            rdr2.Close()
         End While
+        rdr.Close()
         rdr = Nothing
         rdr2 = Nothing
         gFldName = GetFldPath()
@@ -133,7 +136,7 @@ Partial Public Class frmTotal
             DataGrid1.DataSource = ds.Tables("total")
             Me.DataGrid1.Visible = True
 
-        Catch sqlEx As SqlClient.SqlException
+        Catch sqlEx As SqlCeException
             MsgBox(sqlEx.Message, MsgBoxStyle.Critical, "SQL Error")
         Catch generalEx As Exception
             MsgBox(generalEx.Message, MsgBoxStyle.Critical, "General Error")
@@ -156,6 +159,7 @@ Partial Public Class frmTotal
             GetFldPath = rdrFld("name").ToString
             Exit While
         End While
+        rdrFld.Close()
         rdrFld = Nothing
         Cursor.Current = Cursors.Default
 eError:
@@ -201,7 +205,7 @@ eError:
                 sw.WriteLine(mLine)
                 nCount = nCount + 1
             End While
-        Catch sqlex As SqlClient.SqlException
+        Catch sqlex As SqlCeException
             MsgBox(sqlex.Message, MsgBoxStyle.Critical, "SQL Error")
         Catch genex As Exception
             MsgBox(genex.Message, MsgBoxStyle.Critical, "General Error")
@@ -282,7 +286,7 @@ eError:
                 rdr = Nothing
                 Exit Function
             End While
-        Catch sqlex As SqlClient.SqlException
+        Catch sqlex As SqlCeException
             MsgBox(sqlex.Message, MsgBoxStyle.Critical, "SQL Error")
         Catch genex As Exception
             MsgBox(genex.Message, MsgBoxStyle.Critical, "General Error")
