@@ -21,7 +21,8 @@ Public Class PrevInstance
             ' A zero handle means failure and counts as no instance running.
             If CreateMutex(IntPtr.Zero, True, siteName) Then
                 '   Returns success if it has been closed previously
-                If (GetLastError() = ERROR_ALREADY_EXISTS) Then
+                ' Read from the marshaller, which keeps the error CreateMutex set.
+                If (Runtime.InteropServices.Marshal.GetLastWin32Error() = ERROR_ALREADY_EXISTS) Then
                     '   Instance already exists
                     Return True
                 End If
