@@ -74,12 +74,12 @@ Public Class frmEditStock
 
         ComboBox1.Items.Clear()
 
-        Dim MyID As String
+        Dim MyLocationName As String
         While (SQLdr.Read() = True)
-            MyID = SQLdr("name").ToString
+            MyLocationName = SQLdr("name").ToString
             ' Names are trimmed here and again in SaveToList before they name a table.
-            MyID = Trim(MyID)
-            ComboBox1.Items.Add(MyID)
+            MyLocationName = Trim(MyLocationName)
+            ComboBox1.Items.Add(MyLocationName)
         End While
         SQLdr = Nothing
 
@@ -95,9 +95,9 @@ recouperr:
     End Sub
 
     ''' <summary>
-    ''' Each location has its own table, and tFileName is that table's name.
+    ''' Each location has its own table, and tTableName is that table's name.
     ''' </summary>
-    Private Sub SaveToList(ByVal tFileName As String)
+    Private Sub SaveToList(ByVal tTableName As String)
 
         Dim FLocation As String
         Dim MyDB As String
@@ -121,10 +121,10 @@ recouperr:
             SQLconn.Open()
             SQLcmd.Connection = SQLconn
 
-            tFileName = Trim(tFileName)
+            tTableName = Trim(tTableName)
             ' Table names cannot be parameters, so the name is bracketed with any ] doubled. For
             ' example, A]B becomes [A]]B].
-            SQLcmd1 = New System.Data.SqlServerCe.SqlCeCommand("select * from [" & Replace(tFileName, "]", "]]") & "]", SQLconn)
+            SQLcmd1 = New System.Data.SqlServerCe.SqlCeCommand("select * from [" & Replace(tTableName, "]", "]]") & "]", SQLconn)
             Try
                 SQLdr = SQLcmd1.ExecuteReader()
 
@@ -172,7 +172,7 @@ recouperr:
         For Each eachitem In listView1.Items
             If eachitem.Checked Then
                 MyKey = Trim(eachitem.Text)
-                Call RemoveBCode(MyKey)
+                Call RemoveStock(MyKey)
             End If
         Next eachitem
 
@@ -184,7 +184,7 @@ recouperr:
     ''' <summary>
     ''' The argument is matched against accountno in the table of the location now in the combo box.
     ''' </summary>
-    Public Sub RemoveBCode(ByVal MyBarcode As String)
+    Public Sub RemoveStock(ByVal MyAccountNo As String)
         Dim MyDB As String
         Dim SQLconn As System.Data.SqlServerCe.SqlCeConnection
         Dim SQLcmd As System.Data.SqlServerCe.SqlCeCommand
@@ -204,7 +204,7 @@ recouperr:
             ' Uses the same bracket quoting as SaveToList. The account is still passed as a
             ' parameter.
             SQLcmd.CommandText = "delete from [" & Replace(Trim(ComboBox1.Text), "]", "]]") & "] where accountno=@accountno"
-            SQLcmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@accountno", MyBarcode))
+            SQLcmd.Parameters.Add(New System.Data.SqlServerCe.SqlCeParameter("@accountno", MyAccountNo))
             SQLcmd.ExecuteNonQuery()
 
         Catch ex As System.Data.SqlServerCe.SqlCeException

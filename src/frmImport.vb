@@ -148,7 +148,7 @@ Public Class frmImport
     Private Sub cmdImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImport.Click
         Dim response As Integer
         Dim MyFileName As String
-        Dim MypathName As String
+        Dim MyPathName As String
         cmdImport.Enabled = False
         ' Define.gSaveFlag is set only after a full import, so the export offer appears only when
         ' imported data may exist.
@@ -526,7 +526,7 @@ AddRecError:
 
 
         ' Any error jumps to NoLocation and skips the close below.
-        On Error GoTo noLocation
+        On Error GoTo NoLocation
         If Not File.Exists(MylogFName) Then
             Exit Sub
         End If
@@ -713,10 +713,10 @@ NoLocation:
                 cnt = cnt + 1
                 txtSaved.Text = Trim(CStr(cnt))
             End While
-        Catch myExpection As SqlCeException
-            MsgBox(myExpection.Message, MsgBoxStyle.Critical, "SQL Error")
-        Catch myExpection As Exception
-            MsgBox(myExpection.Message, MsgBoxStyle.Critical, "General Error")
+        Catch myException As SqlCeException
+            MsgBox(myException.Message, MsgBoxStyle.Critical, "SQL Error")
+        Catch myException As Exception
+            MsgBox(myException.Message, MsgBoxStyle.Critical, "General Error")
         End Try
 
 
@@ -791,10 +791,10 @@ NoLocation:
                 cnt = cnt + 1
                 txtSaved.Text = Trim(CStr(cnt))
             End While
-        Catch myExpection As SqlCeException
-            MsgBox(myExpection.Message, MsgBoxStyle.Critical, "SQL Error")
-        Catch myExpection As Exception
-            MsgBox(myExpection.Message, MsgBoxStyle.Critical, "General Error")
+        Catch myException As SqlCeException
+            MsgBox(myException.Message, MsgBoxStyle.Critical, "SQL Error")
+        Catch myException As Exception
+            MsgBox(myException.Message, MsgBoxStyle.Critical, "General Error")
         End Try
 
 
@@ -816,11 +816,11 @@ NoLocation:
 
     End Sub
     Private Sub cmdTotal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTotal.Click
-        Dim ux As frmTotal
+        Dim frm As frmTotal
         ' Disabling Import keeps createDB from deleting the database while frmTotal is open.
         cmdImport.Enabled = False
-        ux = New frmTotal
-        ux.Show()
+        frm = New frmTotal
+        frm.Show()
     End Sub
     Sub FileLocationRead(ByVal strFname As String)
         Dim MylogFName As String = "\My Documents\stocktake.sdf"
@@ -1085,7 +1085,7 @@ NoLocation:
         Dim ds As SqlCeCommand
         Dim dataread As SqlCeDataReader
         ' Errors jump to NoFile and skip the close and cursor reset.
-        On Error GoTo noFile
+        On Error GoTo NoFile
 
         If Not File.Exists("\My Documents\stocktake.sdf") Then
             Exit Sub

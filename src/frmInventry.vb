@@ -165,7 +165,7 @@ Partial Public Class frmInventry
                 acct = sqlReader1.Item("accountno").ToString()
                 ' Only the first matching barcode row is used. The jump skips the fallback below,
                 ' which keeps the typed text as the stock code.
-                GoTo here1
+                GoTo BarcodeFound
             Loop
         Catch myException As SqlCeException
             MsgBox(myException.Message, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "SQL Error")
@@ -174,7 +174,7 @@ Partial Public Class frmInventry
         End Try
         ' Reached when no barcode row matched or the barcode query failed.
         acct = barcode
-here1:
+BarcodeFound:
         acct = Trim(acct)
         sqlString2 = "select * from inventry where accountno=@accountno"
         cmd2 = New SqlCeCommand(sqlString2, SqlCe)
@@ -191,7 +191,7 @@ here1:
                 cmdSum.Visible = True
                 bFound = True
                 ' Skips the "No Record" reset below, so only the first inventry row is shown.
-                GoTo here2
+                GoTo ItemFound
             Loop
         Catch myException As SqlCeException
             MsgBox(myException.Message, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "SQL Error")
@@ -205,7 +205,7 @@ here1:
         txtPrice1.Text = ""
         txtCost.Text = ""
         cmdSum.Visible = False
-here2:
+ItemFound:
         txtInput.Text = ""
         txtInput.Focus()
 

@@ -31,16 +31,16 @@ Public Class frmList
     End Sub
     Private Sub ShowData()
         Dim sDataSource As String = "\My Documents\stocktake.sdf"
-        Dim conPurchase As SqlCeConnection
-        conPurchase = New SqlCeConnection("Data Source=" & sDataSource)
+        Dim cn As SqlCeConnection
+        cn = New SqlCeConnection("Data Source=" & sDataSource)
         Dim cmd As New SqlCeCommand
         Dim ds As New DataSet
         Dim da As New SqlCeDataAdapter
-        conPurchase.Open()
+        cn.Open()
         sSQL = "select accountno,title,remarks, retail from inventry where accountno like @search OR title like @search ORDER BY accountno ASC"
         Try
             cmd.CommandText = sSQL
-            cmd.Connection = conPurchase
+            cmd.Connection = cn
             ' One parameter serves both LIKE tests. The surrounding % signs let the text match
             ' anywhere in the code or title, so an empty search matches every non-null value.
             cmd.Parameters.Add(New SqlCeParameter("@search", "%" & PickSearch & "%"))
@@ -53,8 +53,8 @@ Public Class frmList
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "General Error")
         End Try
-        conPurchase.Close()
-        conPurchase = Nothing
+        cn.Close()
+        cn = Nothing
     End Sub
     Private Sub DataGrid1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGrid1.Click
 

@@ -74,7 +74,7 @@ Err_Save:
 
     End Sub
 
-    Private Sub frmInventry_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmStocktake_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Cursor.Current = Cursors.WaitCursor
         flagLoad = True
@@ -142,7 +142,7 @@ Err_Save:
 
     End Function
 
-    Private Sub frmInventry_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmStocktake_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
     End Sub
 
@@ -319,12 +319,12 @@ Err_Save:
         ' parameter.
         sSQL = "select * from " & Trim(gInUseName) & " where accountno=@accountno"
 
-        Dim cmdays As New SqlCeCommand(sSQL, cn)
-        cmdays.Parameters.Add(New SqlCeParameter("@accountno", MyKey))
+        Dim cmdStock As New SqlCeCommand(sSQL, cn)
+        cmdStock.Parameters.Add(New SqlCeParameter("@accountno", MyKey))
 
         Try
 
-            dr = cmdays.ExecuteReader()
+            dr = cmdStock.ExecuteReader()
             'NOW TRANSFER THEM
             Do While dr.Read
                 'get the key
@@ -521,7 +521,7 @@ FoundOK3:
         Dim cn As SqlCeConnection
         Dim cmd As SqlCeCommand
         Dim dr As SqlCeDataReader
-        Dim sSQL3 As String
+        Dim sOnHand As String
 
         Dim db As String = "\My Documents\stocktake.sdf"
         cn = New SqlCeConnection("Data Source=" & db)
@@ -536,15 +536,15 @@ FoundOK3:
 
         sSQL = "select * from " & Trim(gInUseName) & " where accountno=@accountno"
 
-        Dim cmdays As New SqlCeCommand(sSQL, cn)
-        cmdays.Parameters.Add(New SqlCeParameter("@accountno", MyAccountNo))
+        Dim cmdStock As New SqlCeCommand(sSQL, cn)
+        cmdStock.Parameters.Add(New SqlCeParameter("@accountno", MyAccountNo))
         Try
 
-            dr = cmdays.ExecuteReader()
+            dr = cmdStock.ExecuteReader()
             'NOW TRANSFER THEM
             Do While dr.Read
                 'get the key
-                sSQL3 = dr("onhandq").ToString
+                sOnHand = dr("onhandq").ToString
 
                 GoTo FoundOK
             Loop
@@ -557,7 +557,7 @@ FoundOK3:
 
         ' Reached when there is no row for this item at this location. A blank on-hand is later
         ' counted as zero.
-        sSQL3 = ""
+        sOnHand = ""
 FoundOK:
 
         If Not dr Is Nothing Then dr.Close()
@@ -566,7 +566,7 @@ FoundOK:
         cn.Close()
         cn = Nothing
 
-        Return sSQL3
+        Return sOnHand
     End Function
 
     Private Sub cmdList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdList.Click
@@ -669,14 +669,14 @@ FoundOK:
 
         ' Written before reading stock, so the chosen location is kept in the database for the
         ' next time the form loads.
-        SaveToInUse2()
+        SaveToInUse()
 
         txtOnHand.Text = ReadShopStock(Trim(txtAccountNo.Text))
 
         txtInput.Focus()
 
     End Sub
-    Private Sub SaveToInUse2()
+    Private Sub SaveToInUse()
 
         'must declare the database and recordset
         Dim db As String = "\My Documents\stocktake.sdf"
