@@ -159,7 +159,7 @@ L0:
         If InStr(1, AnyString, "'") > 0 Then
             Return True
         End If
-        If InStr(1, AnyString, Chr(34)) > 0 Then
+        If InStr(1, AnyString, ControlChars.Quote) > 0 Then
             Return True
         End If
         If InStr(1, AnyString, "#") > 0 Then
@@ -191,8 +191,8 @@ L0:
             If InStr(1, AnyString, "'") > 0 Then
                 AnyString = AnyString.Replace("'", "X")
             Else
-                If InStr(1, AnyString, Chr(34)) > 0 Then
-                    AnyString = AnyString.Replace(Chr(34), "X")
+                If InStr(1, AnyString, ControlChars.Quote) > 0 Then
+                    AnyString = AnyString.Replace(ControlChars.Quote, "X")
                 Else
                     If InStr(1, AnyString, "#") > 0 Then
                         AnyString = AnyString.Replace("#", "X")

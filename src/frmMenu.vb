@@ -258,7 +258,7 @@ L0:
 
     Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         If File.Exists("\My Documents\stocktake.sdf") = False Then
-            MsgBox("No database installed, please run setup", 0, "Smart POS")
+            MsgBox("No database installed, please run setup", MsgBoxStyle.OkOnly, "Smart POS")
         Else
             Cursor.Current = Cursors.WaitCursor
             ' Define.gInUseName is loaded before frmStocktake is created, so the new form can use
@@ -308,7 +308,7 @@ L0:
 
     Private Sub PictureBox2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox2.Click
         If File.Exists("\My Documents\stocktake.sdf") = False Then
-            MsgBox("No database installed, please run setup", 0, "Smart POS")
+            MsgBox("No database installed, please run setup", MsgBoxStyle.OkOnly, "Smart POS")
         Else
             Cursor.Current = Cursors.WaitCursor
             Dim frm As New frmInventry
@@ -323,7 +323,7 @@ L0:
 
     Private Sub PictureBox3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox3.Click
         If File.Exists("\My Documents\stocktake.sdf") = False Then
-            MsgBox("No database installed, please run setup", 0, "Smart POS")
+            MsgBox("No database installed, please run setup", MsgBoxStyle.OkOnly, "Smart POS")
         Else
             Cursor.Current = Cursors.WaitCursor
             Dim frm As New frmNewBarcode

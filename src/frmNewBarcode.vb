@@ -223,9 +223,9 @@ Public Class frmNewBarcode
 
 
         Catch ex As SqlCeException
-            MsgBox(ex.Message, 16, "SQL Error")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "SQL Error")
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "General Error")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "General Error")
         End Try
 
         If Not found Then
