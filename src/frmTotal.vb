@@ -171,11 +171,10 @@ eError:
     ''' table.
     ''' </summary>
     Public Sub SaveToTotalFile(ByVal myFname As String)
-        '-1-
         Dim sw As System.IO.StreamWriter
         sw = New System.IO.StreamWriter(myFname)
 
-        '-2- New file write 1st line (title)
+        ' New file write 1st line (title)
         Dim mAccountNo As String = "Account No"
         Dim mTitle As String = "Title"
         Dim mOnHandQ As String = "Quantity"
@@ -210,7 +209,6 @@ eError:
         Catch genex As Exception
             MsgBox(genex.Message, MsgBoxStyle.Critical, "General Error")
         End Try
-        '-----end
         sw.Close()
 
     End Sub
