@@ -27,7 +27,6 @@ Public Class frmList
         flagOK = True
         gSearchFlag = False
         Me.Dispose(True)
-        Me.Dispose(True)
     End Sub
     Private Sub ShowData()
         Dim sDataSource As String = "\My Documents\stocktake.sdf"
@@ -48,8 +47,7 @@ Public Class frmList
             da.Fill(ds, "inventry")
             DataGrid1.DataSource = ds.Tables("Inventry")
         Catch ex As SqlCeException
-            Dim sqlEx As SqlCeException = ex
-            MsgBox(sqlEx.Message, MsgBoxStyle.Critical, "SQL Error")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "SQL Error")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "General Error")
         End Try

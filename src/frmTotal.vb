@@ -224,7 +224,6 @@ eError:
 
         Dim myaccountno1 As String = Trim(MyAccountNo)
         Dim mytitle1 As String = Trim(MyTitle)
-        Dim myonhandq As String = MyOnHand
 
         If Trim(myaccountno1) > "" Then
 
@@ -234,7 +233,7 @@ eError:
                 Try
                     ' Account and title go in as parameters, while the quantity is written
                     ' into the SQL text as a number.
-                    Cmd.CommandText = "insert into total(accountno,title,onhandq) values (@accountno,@title," + CStr(CType(myonhandq, Double)) + ")"
+                    Cmd.CommandText = "insert into total(accountno,title,onhandq) values (@accountno,@title," + CStr(MyOnHand) + ")"
                     Cmd.Parameters.Add(New SqlCeParameter("@accountno", myaccountno1))
                     Cmd.Parameters.Add(New SqlCeParameter("@title", mytitle1))
                     Cmd.ExecuteNonQuery()
@@ -246,7 +245,7 @@ eError:
             Else
                 ' The new total is the stored quantity plus this row; for example, 5 already
                 ' stored and 3 counted here gives 8.
-                gOnHandQ = gOnHandQ + CType(myonhandq, Double)
+                gOnHandQ = gOnHandQ + MyOnHand
                 Try
                     Cmd.Connection = cn
                     Cmd.CommandText = "update total set onhandq = " + CStr(gOnHandQ) + "  where accountno=@accountno"
