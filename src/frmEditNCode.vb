@@ -38,7 +38,6 @@ Public Class frmEditNCode
         Dim SQLcmd As System.Data.SqlServerCe.SqlCeCommand
         Dim SQLcmd1 As System.Data.SqlServerCe.SqlCeCommand
         Dim SQLdr As System.Data.SqlServerCe.SqlCeDataReader
-        Dim MyEng As System.Data.SqlServerCe.SqlCeEngine
 
         ' A missing database file leaves the list empty with no message.
         FLocation = "\My Documents\stocktake.sdf"
@@ -46,8 +45,6 @@ Public Class frmEditNCode
             Exit Sub
         Else
             MyDB = FLocation
-
-            MyEng = New System.Data.SqlServerCe.SqlCeEngine("Data Source=" & MyDB)
 
             SQLconn = New System.Data.SqlServerCe.SqlCeConnection("Data Source=" & MyDB)
             SQLcmd = New System.Data.SqlServerCe.SqlCeCommand
@@ -114,11 +111,8 @@ Public Class frmEditNCode
         Dim MyDB As String
         Dim SQLconn As System.Data.SqlServerCe.SqlCeConnection
         Dim SQLcmd As System.Data.SqlServerCe.SqlCeCommand
-        Dim MyEng As System.Data.SqlServerCe.SqlCeEngine
 
         MyDB = "\My Documents\stocktake.sdf"
-
-        MyEng = New System.Data.SqlServerCe.SqlCeEngine("Data Source=" & MyDB)
 
         SQLconn = New System.Data.SqlServerCe.SqlCeConnection("Data Source=" & MyDB)
         SQLcmd = New System.Data.SqlServerCe.SqlCeCommand

@@ -51,7 +51,6 @@ Public Class frmEditStock
         Dim SQLcmd As System.Data.SqlServerCe.SqlCeCommand
         Dim SQLcmd1 As System.Data.SqlServerCe.SqlCeCommand
         Dim SQLdr As System.Data.SqlServerCe.SqlCeDataReader
-        Dim MyEng As System.Data.SqlServerCe.SqlCeEngine
 
         FLocation = "\My Documents\stocktake.sdf"
         'check file exist or not
@@ -60,8 +59,6 @@ Public Class frmEditStock
         End If
 
         MyDB = FLocation
-
-        MyEng = New System.Data.SqlServerCe.SqlCeEngine("Data Source=" & MyDB)
 
         SQLconn = New System.Data.SqlServerCe.SqlCeConnection("Data Source=" & MyDB)
         SQLcmd = New System.Data.SqlServerCe.SqlCeCommand
@@ -105,15 +102,12 @@ recouperr:
         Dim SQLcmd As System.Data.SqlServerCe.SqlCeCommand
         Dim SQLcmd1 As System.Data.SqlServerCe.SqlCeCommand
         Dim SQLdr As System.Data.SqlServerCe.SqlCeDataReader
-        Dim MyEng As System.Data.SqlServerCe.SqlCeEngine
 
         FLocation = "\My Documents\stocktake.sdf"
         If Not System.IO.File.Exists(FLocation) Then
             Exit Sub
         Else
             MyDB = FLocation
-
-            MyEng = New System.Data.SqlServerCe.SqlCeEngine("Data Source=" & MyDB)
 
             SQLconn = New System.Data.SqlServerCe.SqlCeConnection("Data Source=" & MyDB)
             SQLcmd = New System.Data.SqlServerCe.SqlCeCommand
@@ -161,7 +155,6 @@ recouperr:
     Private Sub cmdRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemove.Click
         Dim eachitem As System.Windows.Forms.ListViewItem
         Dim MyKey As String
-        Dim Mytitle As String
 
         If listView1.Items.Count = 0 Then
             Exit Sub
@@ -188,11 +181,8 @@ recouperr:
         Dim MyDB As String
         Dim SQLconn As System.Data.SqlServerCe.SqlCeConnection
         Dim SQLcmd As System.Data.SqlServerCe.SqlCeCommand
-        Dim MyEng As System.Data.SqlServerCe.SqlCeEngine
 
         MyDB = "\My Documents\stocktake.sdf"
-
-        MyEng = New System.Data.SqlServerCe.SqlCeEngine("Data Source=" & MyDB)
 
         SQLconn = New System.Data.SqlServerCe.SqlCeConnection("Data Source=" & MyDB)
         SQLcmd = New System.Data.SqlServerCe.SqlCeCommand

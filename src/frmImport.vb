@@ -23,7 +23,6 @@ Public Class frmImport
     ''' The form has no control box, so this button is how it is closed.
     ''' </summary>
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
-        Dim response As Integer
 
         Me.Dispose(True)
 
@@ -147,7 +146,6 @@ Public Class frmImport
 
     Private Sub cmdImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImport.Click
         Dim response As Integer
-        Dim MyFileName As String
         Dim MyPathName As String
         cmdImport.Enabled = False
         ' Define.gSaveFlag is set only after a full import, so the export offer appears only when
@@ -215,8 +213,6 @@ Public Class frmImport
     End Sub
     Sub FileCSVRead(ByVal strFname As String)
         Dim MylogFName As String = "\My Documents\stocktake.sdf"
-        Dim IngFName As String
-        Dim MystkFldName As String
         Dim MyRRP As String
         Dim MyAccountNo As String
         Dim MyCost As String
@@ -224,35 +220,22 @@ Public Class frmImport
         Dim MyRemarks As String
 
 
-        Dim sLine, sFName As String
-        Dim j, c, k As Integer
-        Dim s1, s2 As String
+        Dim sLine As String
+        Dim s1 As String
         Dim sy() As String
         Dim fp As StreamReader
         Dim sChar As String
 
-        Dim ENG As New SqlCeEngine("Data Source=" + MylogFName)
         Dim conn As New SqlCeConnection("Data Source=" + MylogFName)
 
 
         Dim cmd As New SqlCeCommand
-        Dim ds As SqlCeCommand
-        Dim dataread As SqlCeDataReader
-        Dim sSQL1, sq1, strTableName As String
         Dim lCnt As Long
         Dim sSQL As String = "insert into inventry values "
-        Dim IsTableExisted As Boolean = False
-        Dim TempNo As Integer
-        Dim i, x, h, Y As Integer
+        Dim x As Integer
         Dim A As String
-        Dim sWord As String
-        Dim TtlStr(), sChar2, Words() As String
-        Dim cnt As Integer = 0
-        Dim cnt2 As Integer = 0
 
         conn.Open()
-        Dim dr As SqlCeDataReader
-        Dim loop1 As Integer
 
         cmd.Connection = conn
         Try
@@ -369,40 +352,24 @@ AddRecError:
     End Sub
     Sub FileCSVReadBarcode(ByVal strFName As String)
         Dim MylogFName As String = "\My Documents\stocktake.sdf"
-        Dim IngFName As String
-        Dim MystkFldName As String
         Dim MyAccountNo As String
         Dim MyBcode As String
 
-        Dim sLine, sFName As String
-        Dim j, c, k As Integer
-        Dim s1, s2 As String
+        Dim sLine As String
+        Dim s1 As String
         Dim sy() As String
         Dim fp As StreamReader
         Dim sChar As String
 
-        Dim ENG As New SqlCeEngine("Data Source=" + MylogFName)
         Dim conn As New SqlCeConnection("Data Source=" + MylogFName)
 
 
         Dim cmd As New SqlCeCommand
-        Dim ds As SqlCeCommand
-        Dim dataread As SqlCeDataReader
-        Dim sSQL1, sq1, strTableName As String
         Dim lCnt As Long
-        Dim sSQL As String = "insert into inventry values "
-        Dim IsTableExisted As Boolean = False
-        Dim TempNo As Integer
-        Dim i, x, h, Y As Integer
+        Dim x As Integer
         Dim A As String
-        Dim sWord As String
-        Dim TtlStr(), sChar2, Words() As String
-        Dim cnt As Integer = 0
-        Dim cnt2 As Integer = 0
 
         conn.Open()
-        Dim dr As SqlCeDataReader
-        Dim loop1 As Integer
 
         cmd.Connection = conn
         Try
@@ -478,7 +445,6 @@ AddRecError:
     End Sub
     Private Sub MakeLocationTable()
         Dim MylogFName As String = "\My Documents\stocktake.sdf"
-        Dim ENG As New SqlCeEngine("Data Source=" + MylogFName)
         Dim conn As New SqlCeConnection("Data Source=" + MylogFName)
         Dim cmd As New SqlCeCommand
 
@@ -487,8 +453,6 @@ AddRecError:
 
 
         conn.Open()
-        Dim dr As SqlCeDataReader
-        Dim loop1 As Integer
 
         cmd.Connection = conn
         ds = New SqlCeCommand("select * from location", conn)
@@ -518,7 +482,6 @@ AddRecError:
     End Sub
     Private Sub SaveToInLocation()
         Dim MylogFName As String = "\My Documents\stocktake.sdf"
-        Dim ENG As SqlCeEngine
         Dim conn As SqlCeConnection
         Dim cmd As SqlCeCommand
         Dim ds As SqlCeCommand
@@ -530,12 +493,9 @@ AddRecError:
         If Not File.Exists(MylogFName) Then
             Exit Sub
         End If
-        ENG = New SqlCeEngine("Data Source=" + MylogFName)
         conn = New SqlCeConnection("Data Source=" + MylogFName)
         cmd = New SqlCeCommand
         conn.Open()
-        Dim dr As SqlCeDataReader
-        Dim loop1 As Integer
 
         cmd.Connection = conn
 
@@ -581,7 +541,6 @@ NoLocation:
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         Dim MylogFName As String
-        Dim ENG As SqlCeEngine
         Dim conn As SqlCeConnection
         Dim cmd As SqlCeCommand
         Dim ds As SqlCeCommand
@@ -599,7 +558,6 @@ NoLocation:
         MylogFName = "\My Documents\stocktake.sdf"
 
 
-        ENG = New SqlCeEngine("Data Source=" + MylogFName)
         conn = New SqlCeConnection("Data Source=" + MylogFName)
         cmd = New SqlCeCommand
         conn.Open()
@@ -645,28 +603,16 @@ NoLocation:
     End Sub
     Sub SaveToFile(ByVal myFname As String, ByVal MyDBName As String)
         Dim MylogFName As String
-        Dim ENG As SqlCeEngine
         Dim conn As SqlCeConnection
-        Dim cmd As SqlCeCommand
         Dim ds As SqlCeCommand
         Dim dataread As SqlCeDataReader
 
-        Dim sd As Date
-        Dim myinward As String
-        Dim sql As String
-        Dim d1 As String
-        Dim d2 As String
         Dim acnum As String
         Dim sTitle As String
-        Dim sRemarks As String
         Dim sQty As String
 
-        Dim mystk As String
         Dim myStr As String
-        Dim myDate As String
         Dim cnt As Integer
-        Dim errLog As String
-        Dim myActNum As String
 
         MyDBName = Trim(MyDBName)
         ' Opening the writer replaces any existing file of that name. The header row is written
@@ -676,8 +622,6 @@ NoLocation:
         acnum = "Account No" ' separate
         sTitle = "Title" ' separate
         sQty = "Quantity" ' separate
-
-        sRemarks = ""
 
         myStr = acnum + "," + sTitle + "," + sQty
         myWriter.WriteLine(myStr)
@@ -691,7 +635,6 @@ NoLocation:
         End If
         MylogFName = "\My Documents\stocktake.sdf"
         conn = New SqlCeConnection("Data Source=" + MylogFName)
-        cmd = New SqlCeCommand
         conn.Open()
         ' Same bracket quoting as when the location table was created, so the names match.
         sSQL = "select * from [" & Replace(MyDBName, "]", "]]") & "]"
@@ -736,25 +679,14 @@ NoLocation:
 
     Sub SaveToBarcode(ByVal myFname As String)
         Dim MylogFName As String
-        Dim ENG As SqlCeEngine
         Dim conn As SqlCeConnection
-        Dim cmd As SqlCeCommand
         Dim ds As SqlCeCommand
         Dim dataread As SqlCeDataReader
 
-        Dim sd As Date
-        Dim myinward As String
-        Dim sql As String
-        Dim d1 As String
-        Dim d2 As String
         Dim acnum As String
         Dim barcode As String
-        Dim mystk As String
         Dim myStr As String
-        Dim myDate As String
         Dim cnt As Integer
-        Dim errLog As String
-        Dim myActNum As String
 
         Dim myWriter As New StreamWriter(myFname)
 
@@ -773,7 +705,6 @@ NoLocation:
         End If
         MylogFName = "\My Documents\stocktake.sdf"
         conn = New SqlCeConnection("Data Source=" + MylogFName)
-        cmd = New SqlCeCommand
         conn.Open()
         sSQL = "select * from newbarcode"
         ds = New SqlCeCommand(sSQL, conn)
@@ -824,35 +755,17 @@ NoLocation:
     End Sub
     Sub FileLocationRead(ByVal strFname As String)
         Dim MylogFName As String = "\My Documents\stocktake.sdf"
-        Dim IngFName As String
-        Dim MystkFldName As String
-        Dim MyRRP As Double
-        Dim MyAccountNo As String
-        Dim MyOnHandQ As Double
-        Dim MyTitle As String
-        Dim MyRemarks As String
 
 
-        Dim sLine, sFName As String
-        Dim j, c, k As Integer
-        Dim s1, s2 As String
-        Dim sy() As String
+        Dim sLine As String
         Dim fp As StreamReader
-        Dim sChar As String
 
-        Dim ENG As New SqlCeEngine("Data Source=" + MylogFName)
         Dim conn As New SqlCeConnection("Data Source=" + MylogFName)
 
 
         Dim cmd As New SqlCeCommand
-        Dim ds As SqlCeCommand
-        Dim dataread As SqlCeDataReader
-        Dim sSQL1, sq1, strTableName As String
         Dim lCnt As Long
-        Dim sSQL As String = "insert into inventry values "
         conn.Open()
-        Dim dr As SqlCeDataReader
-        Dim loop1 As Integer
 
         cmd.Connection = conn
         Try
@@ -898,20 +811,13 @@ NoLocation:
         Dim myFldName As String
 
         Dim sy() As String
-        Dim i, j, c, k As Integer
+        Dim i As Integer
         Dim s1, s2 As String
-        Dim ENG As New SqlCeEngine("Data Source=" + MylogFName)
         Dim conn As New SqlCeConnection("Data Source=" + MylogFName)
 
 
         Dim cmd As New SqlCeCommand
-        Dim ds As SqlCeCommand
-        Dim dataread As SqlCeDataReader
-        Dim sSQL, sq1, strTableName As String
-        Dim lCnt As Long
         conn.Open()
-        Dim dr As SqlCeDataReader
-        Dim loop1 As Integer
 
         cmd.Connection = conn
         s1 = ","
@@ -956,38 +862,14 @@ NoLocation:
 
     End Sub
     Private Sub CreateStockTable()
-        Dim strTableName As String
         Dim MylogFName As String = "\My Documents\stocktake.sdf"
-        Dim IngFName As String
-        Dim MystkFldName As String
-        Dim MyRRP As Double
-        Dim MyAccountNo As String
-        Dim MyOnHandQ As Double
-        Dim MyTitle As String
-        Dim MyRemarks As String
-        Dim MyRecNo As Long
 
-        Dim sLine, sFName As String
-        Dim j, c, k As Integer
-        Dim s1, s2 As String
-        Dim sy() As String
-        Dim fp As StreamReader
-        Dim sChar As String
-
-        Dim ENG As New SqlCeEngine("Data Source=" + MylogFName)
         Dim conn As New SqlCeConnection("Data Source=" + MylogFName)
 
 
         Dim cmd As New SqlCeCommand
-        Dim ds As SqlCeCommand
-        Dim dataread As SqlCeDataReader
-        Dim sSQL1, sq1 As String
-        Dim lCnt As Long
-        Dim sSQL As String = "insert into inventry values "
 
         conn.Open()
-        Dim dr As SqlCeDataReader
-        Dim loop1 As Integer
 
         cmd.Connection = conn
 
@@ -1008,7 +890,6 @@ NoLocation:
     End Sub
     Private Sub SaveToInUse()
         Dim MylogFName As String = "\My Documents\stocktake.sdf"
-        Dim ENG As New SqlCeEngine("Data Source=" + MylogFName)
         Dim conn As New SqlCeConnection("Data Source=" + MylogFName)
         Dim cmd As New SqlCeCommand
 
@@ -1044,7 +925,6 @@ NoLocation:
     End Sub
     Private Sub SaveToPath(ByVal MyPathName)
         Dim MylogFName As String = "\My Documents\stocktake.sdf"
-        Dim ENG As New SqlCeEngine("Data Source=" + MylogFName)
         Dim conn As New SqlCeConnection("Data Source=" + MylogFName)
         Dim cmd As New SqlCeCommand
 
@@ -1079,10 +959,8 @@ NoLocation:
     End Sub
     Private Sub GetInPath()
         Dim MylogFName As String
-        Dim ENG As SqlCeEngine
         Dim conn As SqlCeConnection
         Dim cmd As SqlCeCommand
-        Dim ds As SqlCeCommand
         Dim dataread As SqlCeDataReader
         ' Errors jump to NoFile and skip the close and cursor reset.
         On Error GoTo NoFile
@@ -1121,7 +999,6 @@ NoFile:
 
 
         Dim MylogFName As String
-        Dim ENG As SqlCeEngine
         Dim conn As SqlCeConnection
         Dim cmd As SqlCeCommand
         Dim ds As SqlCeCommand
@@ -1138,7 +1015,6 @@ NoFile:
         MylogFName = "\My Documents\stocktake.sdf"
 
 
-        ENG = New SqlCeEngine("Data Source=" + MylogFName)
         conn = New SqlCeConnection("Data Source=" + MylogFName)
         cmd = New SqlCeCommand
         conn.Open()

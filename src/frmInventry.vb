@@ -136,13 +136,11 @@ Partial Public Class frmInventry
     Private Sub fSearch()
         Dim cnString As String
         Dim SqlCe As SqlCeConnection
-        Dim SqlCeCmd As SqlCeCommand
         Dim sqlReader1 As SqlCeDataReader
         Dim cmd1 As SqlCeCommand
         Dim cmd2 As SqlCeCommand
         Dim sqlString1 As String
         Dim sqlString2 As String
-        Dim sqlStr As String
         Dim barcode As String
         Dim acct As String
         Dim bFound = False
@@ -151,7 +149,6 @@ Partial Public Class frmInventry
 
         cnString = "\My Documents\stocktake.sdf"
         SqlCe = New SqlCeConnection("Data Source=" & cnString)
-        SqlCeCmd = New SqlCeCommand
         SqlCe.Open()
 
         barcode = Trim(txtInput.Text)
@@ -303,12 +300,10 @@ ItemFound:
         Dim cmd As SqlCeCommand
         Dim SqlCeCmd1 As SqlCeCommand
         Dim cmd1 As SqlCeCommand
-        Dim cmd2 As SqlCeCommand
         Dim reader1 As SqlCeDataReader
         Dim reader2 As SqlCeDataReader
         Dim qsold As Double
         Dim total As Double
-        Dim strSQL As String
         Dim locname As String
 
 

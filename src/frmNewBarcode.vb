@@ -151,7 +151,6 @@ Public Class frmNewBarcode
         ' name it.
         Dim sc As String = Trim(txtAccountNo.Text)
         Dim db As String = "\My Documents\stocktake.sdf"
-        Dim sqlEngine As New SqlCeEngine("Data Source=" & db)
         Dim cn As New SqlCeConnection("Data Source=" & db)
         Dim cmd As New SqlCeCommand
 
@@ -196,7 +195,6 @@ Public Class frmNewBarcode
         ' Each lookup opens and closes its own connection to the database file.
         Dim db As String = "\My Documents\stocktake.sdf"
         Dim cn As New SqlCeConnection("Data Source=" & db)
-        Dim cmd As New SqlCeCommand
         cn.Open()
 
         Dim tfield As String

@@ -34,7 +34,6 @@ Public Class frmStocktake
 
         'must declare the database and recordset
         Dim db As String = "\My Documents\stocktake.sdf"
-        Dim sqlEngine As New SqlCeEngine("Data Source=" & db)
         Dim cn As New SqlCeConnection("Data Source=" & db)
         Dim cmd, cmd1 As New SqlCeCommand
         Dim dr As SqlCeDataReader
@@ -305,7 +304,6 @@ Err_Save:
         Dim MyKey As String = Trim(txtAccountNo.Text)
 
         db = "\My Documents\stocktake.sdf"
-        Dim sqlEngine As New SqlCeEngine("Data Source=" & db)
         cn = New SqlCeConnection("Data Source=" & db)
 
         cmd = New SqlCeCommand
@@ -416,7 +414,6 @@ Found:
         Dim dr3 As SqlCeDataReader
         Dim dr2 As SqlCeDataReader
 
-        Dim cmd As SqlCeCommand
         Dim cmd2 As SqlCeCommand
         Dim cmd3 As SqlCeCommand
         Dim db As String
@@ -428,8 +425,6 @@ Found:
         db = "\My Documents\stocktake.sdf"
 
         cn = New SqlCeConnection("Data Source=" & db)
-
-        cmd = New SqlCeCommand
 
         cn.Open()
 
@@ -519,13 +514,11 @@ FoundOK3:
     End Sub
     Function ReadShopStock(ByVal MyAccountNo As String) As String
         Dim cn As SqlCeConnection
-        Dim cmd As SqlCeCommand
         Dim dr As SqlCeDataReader
         Dim sOnHand As String
 
         Dim db As String = "\My Documents\stocktake.sdf"
         cn = New SqlCeConnection("Data Source=" & db)
-        cmd = New SqlCeCommand
         cn.Open()
 
         ' The location shown in the combo box also becomes gInUseName here, so a later save goes
@@ -680,7 +673,6 @@ FoundOK:
 
         'must declare the database and recordset
         Dim db As String = "\My Documents\stocktake.sdf"
-        Dim sqlEngine As New SqlCeEngine("Data Source=" & db)
         Dim cn As New SqlCeConnection("Data Source=" & db)
         Dim cmd As New SqlCeCommand
 

@@ -178,14 +178,12 @@ eError:
         Dim mAccountNo As String = "Account No"
         Dim mTitle As String = "Title"
         Dim mOnHandQ As String = "Quantity"
-        Dim mCategory As String = ""
 
 
         Dim mLine As String
         mLine = mAccountNo + "," + mTitle + "," + mOnHandQ
         sw.WriteLine(mLine)
 
-        Dim MyCmdSQL As New SqlCeCommand()
         Dim MyCmd As SqlCeCommand
         Dim MyRdr As SqlCeDataReader
 
@@ -268,7 +266,6 @@ eError:
     ''' gOnHandQ. Otherwise gOnHandQ is reset to 0. Only the first matching row is read.
     ''' </summary>
     Private Function fSearch(ByVal MyInput) As Boolean
-        Dim Cmds2 As New SqlCeCommand()
         Dim sSql As String = "select * from total where accountno=@accountno"
         Dim Cmd As New SqlCeCommand(sSql, cn)
         Cmd.Parameters.Add(New SqlCeParameter("@accountno", MyInput))
