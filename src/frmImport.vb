@@ -1,8 +1,8 @@
 Imports System.Data.SqlServerCe
 Imports System.Data.SqlClient
-Imports System.data.OleDB
+Imports System.Data.OleDb
 Imports System.Environment
-Imports System.io
+Imports System.IO
 Imports OpenNETCF.Windows.Forms
 Imports System.DirectoryServices
 Imports System.Security

@@ -1,4 +1,4 @@
-Imports System.Windows.forms
+Imports System.Windows.Forms
 Imports System.Data.SqlServerCe
 Imports System.Data.SqlClient
 Imports System.Data.Common
@@ -134,8 +134,8 @@ Partial Public Class frmInventry
     ''' inventry row found and, only on a match, runs Calculation.
     ''' </summary>
     Private Sub fSearch()
-        Dim cnString As String
-        Dim SqlCe As SqlCeConnection
+        Dim db As String
+        Dim cn As SqlCeConnection
         Dim sqlReader1 As SqlCeDataReader
         Dim cmd1 As SqlCeCommand
         Dim cmd2 As SqlCeCommand
@@ -147,13 +147,13 @@ Partial Public Class frmInventry
         Dim reader2 As SqlCeDataReader
 
 
-        cnString = "\My Documents\stocktake.sdf"
-        SqlCe = New SqlCeConnection("Data Source=" & cnString)
-        SqlCe.Open()
+        db = "\My Documents\stocktake.sdf"
+        cn = New SqlCeConnection("Data Source=" & db)
+        cn.Open()
 
         barcode = Trim(txtInput.Text)
         sqlString1 = "select * from barcode where bcode=@bcode"
-        cmd1 = New SqlCeCommand(sqlString1, SqlCe)
+        cmd1 = New SqlCeCommand(sqlString1, cn)
         cmd1.Parameters.Add(New SqlCeParameter("@bcode", barcode))
         Try
             sqlReader1 = cmd1.ExecuteReader
@@ -174,7 +174,7 @@ Partial Public Class frmInventry
 BarcodeFound:
         acct = Trim(acct)
         sqlString2 = "select * from inventry where accountno=@accountno"
-        cmd2 = New SqlCeCommand(sqlString2, SqlCe)
+        cmd2 = New SqlCeCommand(sqlString2, cn)
         cmd2.Parameters.Add(New SqlCeParameter("@accountno", acct))
         Try
             reader2 = cmd2.ExecuteReader
@@ -210,8 +210,8 @@ ItemFound:
         sqlReader1 = Nothing
         If Not reader2 Is Nothing Then reader2.Close()
         reader2 = Nothing
-        SqlCe.Close()
-        SqlCe = Nothing
+        cn.Close()
+        cn = Nothing
 
         ' Calculation opens its own connection, so it runs after this one is closed.
         If bFound Then
@@ -295,10 +295,10 @@ ItemFound:
     ''' two locations give two summary rows and a stock figure of 8.
     ''' </summary>
     Public Sub Calculation()
-        Dim cnString As String
-        Dim SqlCe As SqlCeConnection
+        Dim db As String
+        Dim cn As SqlCeConnection
         Dim cmd As SqlCeCommand
-        Dim SqlCeCmd1 As SqlCeCommand
+        Dim cmdStock As SqlCeCommand
         Dim cmd1 As SqlCeCommand
         Dim reader1 As SqlCeDataReader
         Dim reader2 As SqlCeDataReader
@@ -307,13 +307,13 @@ ItemFound:
         Dim locname As String
 
 
-        cnString = "\My Documents\stocktake.sdf"
-        SqlCe = New SqlCeConnection("Data Source=" & cnString)
+        db = "\My Documents\stocktake.sdf"
+        cn = New SqlCeConnection("Data Source=" & db)
         cmd = New SqlCeCommand
-        SqlCe.Open()
+        cn.Open()
         Try
 
-            cmd.Connection = SqlCe
+            cmd.Connection = cn
             ' The summary table is emptied first so it only ever holds rows for the current item.
             ' A failure here is swallowed and the count still runs.
             cmd.CommandText = "delete from summary"
@@ -323,8 +323,8 @@ ItemFound:
 
         End Try
 
-        cmd1 = New SqlCeCommand("select * from location", SqlCe)
-        SqlCeCmd1 = New SqlCeCommand
+        cmd1 = New SqlCeCommand("select * from location", cn)
+        cmdStock = New SqlCeCommand
         total = 0
         reader1 = cmd1.ExecuteReader
 
@@ -335,18 +335,18 @@ ItemFound:
             ' A table name cannot be passed as a parameter, so each location name is spliced into
             ' the SQL. Every name in the location table must therefore be an existing table with
             ' accountno and onhandq columns. Nothing catches a failure of this query.
-            SqlCeCmd1.CommandText = "select * from " & locname & " where accountno = @accountno"
-            SqlCeCmd1.Parameters.Clear()
-            SqlCeCmd1.Parameters.Add(New SqlCeParameter("@accountno", Trim(txtAccountNo.Text)))
-            SqlCeCmd1.Connection = SqlCe
-            reader2 = SqlCeCmd1.ExecuteReader
+            cmdStock.CommandText = "select * from " & locname & " where accountno = @accountno"
+            cmdStock.Parameters.Clear()
+            cmdStock.Parameters.Add(New SqlCeParameter("@accountno", Trim(txtAccountNo.Text)))
+            cmdStock.Connection = cn
+            reader2 = cmdStock.ExecuteReader
             Do While reader2.Read
                 ' The text is converted to Double implicitly, so onhandq must hold a number. A
                 ' null or blank value fails the conversion.
                 qsold = reader2.Item("onhandq").ToString()
                 total = total + qsold
                 Try
-                    cmd.Connection = SqlCe
+                    cmd.Connection = cn
                     cmd.CommandText = "insert into summary values (@locname, @qsold)"
                     cmd.Parameters.Clear()
                     cmd.Parameters.Add(New SqlCeParameter("@locname", locname))
@@ -363,8 +363,8 @@ ItemFound:
         reader1.Close()
         reader1 = Nothing
         reader2 = Nothing
-        SqlCe.Close()
-        SqlCe = Nothing
+        cn.Close()
+        cn = Nothing
         ' This replaces the onhandq value fSearch read from inventry with the total counted across
         ' all locations.
         txtOnHand.Text = total
