@@ -9,12 +9,6 @@ Imports System.Data.SqlServerCe
 ''' </summary>
 Public Class frmNewBarcode
 
-    Dim db As String = "\My Documents\stocktake.sdf"
-    Dim sqlEngine As New SqlCeEngine("Data Source=" & db)
-    Dim cn As New SqlCeConnection("Data Source=" & db)
-    Dim cmd As New SqlCeCommand
-
-
     Public Sub New()
         MyBase.New()
 

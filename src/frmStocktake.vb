@@ -19,12 +19,6 @@ Public Class frmStocktake
     End Sub
 
     Dim flagLoad As Boolean
-    'Store in database file
-
-    Dim db As String = "\My Documents\stocktake.sdf"
-    Dim sqlEngine As New SqlCeEngine("Data Source=" & db)
-    Dim cn As New SqlCeConnection("Data Source=" & db)
-    Dim cmd As New SqlCeCommand
 
     Private Sub SaveToInLocation()
 

@@ -16,7 +16,6 @@ Partial Public Class frmTotal
     End Sub
 
     Dim db As String = "\My Documents\stocktake.sdf"
-    Dim sqlEngine As New SqlCeEngine("Data Source=" + db)
     Dim cn As New SqlCeConnection("Data Source=" + db)
 
     Private Sub frmTotal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
